@@ -1,0 +1,49 @@
+Partial Class OutlookForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Xfltwhogotit As System.Windows.Forms.Label
+    Friend WithEvents ButtonWhoGotIt As System.Windows.Forms.Button
+    Friend WithEvents Combofltwhogotit As System.Windows.Forms.TextBox
+    Friend WithEvents XFltBE As System.Windows.Forms.Label
+    Friend WithEvents ButtonBE As System.Windows.Forms.Button
+    Friend WithEvents CombofltBE As System.Windows.Forms.TextBox
+    Friend WithEvents Xfltinge As System.Windows.Forms.Label
+    Friend WithEvents ButtonInge As System.Windows.Forms.Button
+    Friend WithEvents Combofltinge As System.Windows.Forms.TextBox
+    Friend WithEvents Xfltforeman As System.Windows.Forms.Label
+    Friend WithEvents Buttonforeman As System.Windows.Forms.Button
+    Friend WithEvents Combofltforeman As System.Windows.Forms.TextBox
+    Friend WithEvents Xfltcustomer As System.Windows.Forms.Label
+    Friend WithEvents ButtonCustomer As System.Windows.Forms.Button
+    Friend WithEvents Combofltcustomer As System.Windows.Forms.TextBox
+    Friend WithEvents Xfltcipher As System.Windows.Forms.Label
+    Friend WithEvents ButtonCipher As System.Windows.Forms.Button
+    Friend WithEvents combofltcipher As System.Windows.Forms.TextBox
+    Friend WithEvents FltInge As System.Windows.Forms.ComboBox
+    Friend WithEvents FltBe As System.Windows.Forms.ComboBox
+    Friend WithEvents FltFor As System.Windows.Forms.ComboBox
+    Friend WithEvents FltCus As System.Windows.Forms.ComboBox
+    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
+    Friend WithEvents Label99 As System.Windows.Forms.Label
+    Friend WithEvents ComboFltStudy As System.Windows.Forms.ComboBox
+    Friend WithEvents Label98 As System.Windows.Forms.Label
+    Friend WithEvents Label97 As System.Windows.Forms.Label
+    Friend WithEvents Label94 As System.Windows.Forms.Label
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents DateTimeLowDeclare As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimeUpDeclare As System.Windows.Forms.DateTimePicker
+    Friend WithEvents FltUpAmount As System.Windows.Forms.TextBox
+    Friend WithEvents FltLowAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents FltCurrency As System.Windows.Forms.TextBox
+End Class
