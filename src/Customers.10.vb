@@ -404,7 +404,7 @@ Partial Public Class Customers
                         Case 6
                             MyCommand.CommandText = "SELECT * FROM costengtree WHERE treecos_index LIKE ?treeprefix ORDER BY treecos_index"
                     End Select
-                    MyCommand.Parameters.Add("?treeprefix", Trim(UseString) & "%")
+                    MyCommand.Parameters.AddWithValue("?treeprefix", Trim(UseString) & "%")
                 End If
                 MyCommand.Connection = Slave()
                 MyDataAdapt.SelectCommand = MyCommand
@@ -478,11 +478,11 @@ Partial Public Class Customers
                         Case 6
                             MyCommand.CommandText = "INSERT INTO costengtree(treecos_index,treecos_label,treecos_free1,treecos_free2) VALUES(?cliindex,?clilabel,?clifree1,?clifree2)"
                     End Select
-                    MyCommand.Parameters.Add("?cliindex", UseString & Format(NewValue1 + 1, "0000"))
+                    MyCommand.Parameters.AddWithValue("?cliindex", UseString & Format(NewValue1 + 1, "0000"))
                     ' Uses the same Chars4SQL call as the node text, so the stored label and the
                     ' node text match.
-                    MyCommand.Parameters.Add("?clilabel", Chars4SQL("Nouvelle catégorie"))
-                    MyCommand.Parameters.Add("?clifree1", "")
+                    MyCommand.Parameters.AddWithValue("?clilabel", Chars4SQL("Nouvelle catégorie"))
+                    MyCommand.Parameters.AddWithValue("?clifree1", "")
                     MyCommand.Parameters.Add("?clifree2", MySql.Data.MySqlClient.MySqlDbType.Decimal)
                     MyCommand.Connection = Master()
                     MyCommand.ExecuteNonQuery()

@@ -32,7 +32,7 @@ Partial Public Class Customers
 			TheExchangedRecordNumber = Convert.ToInt32(DataGrid1.Item(TheDraggedCustomerRow, 0))
 		Catch myerror As Exception
 			MsgBox("Le curseur doit être placé sur la ligne à partir de " & _
-			"laquelle vous souhaitez insérer les données !", MsgBoxStyle.ExclamationMark, _
+			"laquelle vous souhaitez insérer les données !", MsgBoxStyle.Exclamation, _
 			"Pas de ligne de données")
 			TheDraggedCustomerRow = -1
 			DraggingFromWhichForm = -1
@@ -80,7 +80,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -123,7 +123,7 @@ NewOwner:
 					
 					' When neither view is visible, nothing is filled. For this case the drag
 					' state stays as it was.
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -152,7 +152,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -191,7 +191,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -210,7 +210,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -234,7 +234,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -284,7 +284,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -309,7 +309,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -343,7 +343,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -373,7 +373,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -395,7 +395,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -419,7 +419,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				
@@ -442,7 +442,7 @@ NewOwner:
 			TheExchangedRecordNumber = Convert.ToInt32(DataGrid1.Item(TheDraggedCustomerRow, 0))
 		Catch myerror As Exception
 			MsgBox("Le curseur doit être placé sur la ligne à partir de " & _
-			"laquelle vous souhaitez insérer les données !", MsgBoxStyle.ExclamationMark, _
+			"laquelle vous souhaitez insérer les données !", MsgBoxStyle.Exclamation, _
 			"Pas de ligne de données")
 			TheDraggedCustomerRow = -1
 			DraggingFromWhichForm = -1
@@ -483,7 +483,7 @@ NewOwner:
 						
 					Else
 						
-						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.ExclamationMark, "Insertion impossible")
+						MsgBox("Votre projet n'est pas en mode 'création' ni en mode 'modification' !", MsgBoxStyle.Exclamation, "Insertion impossible")
 						TheDraggedCustomerRow = -1
 						DraggingFromWhichForm = -1
 						TheExchangedRecordNumber = -1
@@ -522,7 +522,7 @@ NewOwner:
 					
 				Else
 					
-					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.ExclamationMark, "Action impossible")
+					MsgBox("L'insertion de données ne peut se faire qu'en vue 'Projets' ou 'Filtres' !", MsgBoxStyle.Exclamation, "Action impossible")
 					
 				End If
 				

@@ -108,7 +108,7 @@ Partial Public Class Customers
                     ' Only rows whose index starts with the branch code are loaded. That keeps a
                     ' limited user inside one branch.
                     MyCMD.CommandText = "SELECT * FROM userstree WHERE treeus_index LIKE ?branch ORDER BY treeus_index"
-                    MyCMD.Parameters.Add("?branch", GLB_MyBranch & "%")
+                    MyCMD.Parameters.AddWithValue("?branch", GLB_MyBranch & "%")
 
                 End If
             Case 6         'coûts
@@ -382,20 +382,20 @@ Partial Public Class Customers
                         ' The same command is reused for every line, so the parameters must be
                         ' cleared. Otherwise each pass would add a second set with the same names.
                         MyCMD.Parameters.Clear()
-                        MyCMD.Parameters.Add("?whoownlevel1", "")
+                        MyCMD.Parameters.AddWithValue("?whoownlevel1", "")
                         ' The customer number is the upper-cased company name, cut to 12
                         ' characters and trimmed. For example, "Dupont et fils" becomes "DUPONT ET
                         ' FI" and "acme" becomes "ACME".
-                        MyCMD.Parameters.Add("?number", Trim(Mid(UCase(Trim(kkk)) & Space(25), 1, 12)))
-                        MyCMD.Parameters.Add("?company", Trim(kkk))
-                        MyCMD.Parameters.Add("?address", Trim(Lineje))
-                        MyCMD.Parameters.Add("?zipcode", Trim(kkkkk))
-                        MyCMD.Parameters.Add("?city", Trim(kk))
-                        MyCMD.Parameters.Add("?lastchguser", Chars4SQL(GLB_Name))
-                        MyCMD.Parameters.Add("?free1", "")
-                        MyCMD.Parameters.Add("?free2", "")
-                        MyCMD.Parameters.Add("?free3", Nothing)
-                        MyCMD.Parameters.Add("?free4", Nothing)
+                        MyCMD.Parameters.AddWithValue("?number", Trim(Mid(UCase(Trim(kkk)) & Space(25), 1, 12)))
+                        MyCMD.Parameters.AddWithValue("?company", Trim(kkk))
+                        MyCMD.Parameters.AddWithValue("?address", Trim(Lineje))
+                        MyCMD.Parameters.AddWithValue("?zipcode", Trim(kkkkk))
+                        MyCMD.Parameters.AddWithValue("?city", Trim(kk))
+                        MyCMD.Parameters.AddWithValue("?lastchguser", Chars4SQL(GLB_Name))
+                        MyCMD.Parameters.AddWithValue("?free1", "")
+                        MyCMD.Parameters.AddWithValue("?free2", "")
+                        MyCMD.Parameters.AddWithValue("?free3", Nothing)
+                        MyCMD.Parameters.AddWithValue("?free4", Nothing)
 
                         Try
                             ' A failed insert, such as a duplicate key, is skipped without notice,

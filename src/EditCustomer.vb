@@ -132,16 +132,16 @@ Public Class EditCustomer
                     ' Contacts are tied to the parent by PassedItemPointed, not by the number in
                     ' TextBox23. The CType throws if that value is not numeric. Example: 42 is
                     ' stored as "42".
-                    MyCommand.Parameters.Add("?number", Format(CType(PassedItemPointed, Integer), "0"))
-                    MyCommand.Parameters.Add("?contactname", (Trim(Chars4SQL(TextBox14.Text))))
-                    MyCommand.Parameters.Add("?telephone", (Trim(Chars4SQL(TextBox18.Text))))
-                    MyCommand.Parameters.Add("?telefax", (Trim(Chars4SQL(TextBox19.Text))))
-                    MyCommand.Parameters.Add("?email", (Trim(Chars4SQL(TextBox20.Text))))
-                    MyCommand.Parameters.Add("?gender", (Trim(Chars4SQL(ComboBox4.Text))))
-                    MyCommand.Parameters.Add("?lastchguser", Chars4SQL(GLB_Name))
-                    MyCommand.Parameters.Add("?comment", (Trim(Chars4SQL(TextBox25.Text))))
-                    MyCommand.Parameters.Add("?free1", "")
-                    MyCommand.Parameters.Add("?free2", "")
+                    MyCommand.Parameters.AddWithValue("?number", Format(CType(PassedItemPointed, Integer), "0"))
+                    MyCommand.Parameters.AddWithValue("?contactname", (Trim(Chars4SQL(TextBox14.Text))))
+                    MyCommand.Parameters.AddWithValue("?telephone", (Trim(Chars4SQL(TextBox18.Text))))
+                    MyCommand.Parameters.AddWithValue("?telefax", (Trim(Chars4SQL(TextBox19.Text))))
+                    MyCommand.Parameters.AddWithValue("?email", (Trim(Chars4SQL(TextBox20.Text))))
+                    MyCommand.Parameters.AddWithValue("?gender", (Trim(Chars4SQL(ComboBox4.Text))))
+                    MyCommand.Parameters.AddWithValue("?lastchguser", Chars4SQL(GLB_Name))
+                    MyCommand.Parameters.AddWithValue("?comment", (Trim(Chars4SQL(TextBox25.Text))))
+                    MyCommand.Parameters.AddWithValue("?free1", "")
+                    MyCommand.Parameters.AddWithValue("?free2", "")
                     MyCommand.Parameters.Add("?free3", MySql.Data.MySqlClient.MySqlDbType.Decimal)
                     MyCommand.Parameters.Add("?free4", MySql.Data.MySqlClient.MySqlDbType.Decimal)
 
@@ -162,16 +162,16 @@ Public Class EditCustomer
                         Case "FOREMEN"
                             MyCommand.CommandText = "INSERT INTO contactsinforeman(forfor_contact_name,forfor_number,forfor_telephone,forfor_telefax,forfor_email,forfor_gender,forfor_lastchguser,forfor_lastchgdate,forfor_comment,forfor_free1,forfor_free2,forfor_free3,forfor_free4) VALUES(?contactname,?number,?telephone,?telefax,?email,?gender,?lastchguser,NOW(),?comment,?free1,?free2,?free3,?free4)"
                     End Select
-                    MyCommand.Parameters.Add("?number", Format(CType(PassedItemPointed, Integer), "0"))
-                    MyCommand.Parameters.Add("?contactname", (Trim(Chars4SQL(TextBox14.Text))))
-                    MyCommand.Parameters.Add("?telephone", (Trim(Chars4SQL(TextBox18.Text))))
-                    MyCommand.Parameters.Add("?telefax", (Trim(Chars4SQL(TextBox19.Text))))
-                    MyCommand.Parameters.Add("?email", (Trim(Chars4SQL(TextBox20.Text))))
-                    MyCommand.Parameters.Add("?gender", (Trim(Chars4SQL(ComboBox4.Text))))
-                    MyCommand.Parameters.Add("?lastchguser", Chars4SQL(GLB_Name))
-                    MyCommand.Parameters.Add("?comment", (Trim(Chars4SQL(TextBox25.Text))))
-                    MyCommand.Parameters.Add("?free1", "")
-                    MyCommand.Parameters.Add("?free2", "")
+                    MyCommand.Parameters.AddWithValue("?number", Format(CType(PassedItemPointed, Integer), "0"))
+                    MyCommand.Parameters.AddWithValue("?contactname", (Trim(Chars4SQL(TextBox14.Text))))
+                    MyCommand.Parameters.AddWithValue("?telephone", (Trim(Chars4SQL(TextBox18.Text))))
+                    MyCommand.Parameters.AddWithValue("?telefax", (Trim(Chars4SQL(TextBox19.Text))))
+                    MyCommand.Parameters.AddWithValue("?email", (Trim(Chars4SQL(TextBox20.Text))))
+                    MyCommand.Parameters.AddWithValue("?gender", (Trim(Chars4SQL(ComboBox4.Text))))
+                    MyCommand.Parameters.AddWithValue("?lastchguser", Chars4SQL(GLB_Name))
+                    MyCommand.Parameters.AddWithValue("?comment", (Trim(Chars4SQL(TextBox25.Text))))
+                    MyCommand.Parameters.AddWithValue("?free1", "")
+                    MyCommand.Parameters.AddWithValue("?free2", "")
                     MyCommand.Parameters.Add("?free3", MySql.Data.MySqlClient.MySqlDbType.Decimal)
                     MyCommand.Parameters.Add("?free4", MySql.Data.MySqlClient.MySqlDbType.Decimal)
 
@@ -205,7 +205,7 @@ Public Class EditCustomer
                 End Select
 
                 MyCommand.CommandText = SQL4Query
-                MyCommand.Parameters.Add("?checknumber", Trim(TextBox23.Text))
+                MyCommand.Parameters.AddWithValue("?checknumber", Trim(TextBox23.Text))
                 MyDataAdapter.SelectCommand = MyCommand
 
                 MyDataAdapter.Fill(MyDataTable)

@@ -374,7 +374,7 @@ Partial Public Class OutlookForm
                     mytable2.Rows.Clear()
                     mycommand2.Connection = Module1.Slave
                     mycommand2.CommandText = "SELECT * FROM databaseusers WHERE us_login=?login"
-                    mycommand2.Parameters.Add("?login", VB.Trim(SharedString1))
+                    mycommand2.Parameters.AddWithValue("?login", VB.Trim(SharedString1))
                     myadapter2.SelectCommand = mycommand2
                     'read
                     myadapter2.Fill(mytable2)
@@ -591,7 +591,7 @@ Partial Public Class OutlookForm
                         mytable2.Rows.Clear()
                         mycommand2.Connection = Module1.Slave
                         mycommand2.CommandText = "SELECT * FROM userstree WHERE treeus_index=?owner"
-                        mycommand2.Parameters.Add("?owner", VB.Trim(GLB_MyBranch))
+                        mycommand2.Parameters.AddWithValue("?owner", VB.Trim(GLB_MyBranch))
                         myadapter2.SelectCommand = mycommand2
                         myadapter2.Fill(mytable2)
                         If mytable2.Rows.Count = 0 Then
@@ -663,7 +663,7 @@ Partial Public Class OutlookForm
                                     mytable2.Rows.Clear()
                                     mycommand2.CommandText = "SELECT * FROM userstree WHERE treeus_index=?owner"
                                     mycommand2.Parameters.Clear()
-                                    mycommand2.Parameters.Add("?owner", Mid(GLB_MyBranch, z, 4))
+                                    mycommand2.Parameters.AddWithValue("?owner", Mid(GLB_MyBranch, z, 4))
                                     myadapter2.SelectCommand = mycommand2
                                     myadapter2.Fill(mytable2)
                                     counter = counter + 1

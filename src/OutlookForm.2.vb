@@ -3,8 +3,6 @@ Imports System.Net.Mail
 Imports System.IO
 Imports MySql.Data.MySqlClient
 Imports System.Threading
-Imports Interop.StdFormat
-Imports Interop.OLEPRNLib
 Imports PM.FilkeepModule.SizeClass
 Partial Public Class OutlookForm
     Inherits System.Windows.Forms.Form

@@ -1,0 +1,3 @@
+Public Class Admin
+    Inherits System.Windows.Forms.Form
+End Class

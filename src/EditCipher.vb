@@ -1,0 +1,3 @@
+Public Class EditCipher
+    Inherits System.Windows.Forms.Form
+End Class

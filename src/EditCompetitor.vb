@@ -1,0 +1,3 @@
+Public Class EditCompetitor
+    Inherits System.Windows.Forms.Form
+End Class

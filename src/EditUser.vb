@@ -1,0 +1,3 @@
+Public Class EditUser
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,4 @@
+Public Class Hierarchie
+    Inherits System.Windows.Forms.Form
+    Friend WithEvents ListBox1 As New ListBox
+End Class

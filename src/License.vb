@@ -1,0 +1,3 @@
+Public Class License
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class Logme
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class OutlookForm
+    Private Sub InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Public Class PasswordForm
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class XlReportsList
+    Inherits System.Windows.Forms.Form
+End Class

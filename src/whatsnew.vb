@@ -1,0 +1,3 @@
+Public Class whatsnew
+    Inherits System.Windows.Forms.Form
+End Class
