@@ -1,3 +1,10 @@
+''' <summary>
+''' Product name and version.
+''' </summary>
 Public Class About
-    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
 End Class

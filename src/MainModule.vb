@@ -59,14 +59,14 @@ Module MainModule
     Friend LastFilterApplied As String = ""
     Friend MyLocation As String = ""
 
-    ' Folder of a full file name, with its last "\"
+    ' Folder of a full file name, with its last "\" (or "/")
     Friend Function GetPath(ByVal FullName As String) As String
-        Return Left(FullName, InStrRev(FullName, "\"))
+        Return Left(FullName, InStrRev(Replace(FullName, "/", "\"), "\"))
     End Function
 
     ' File name of a full file name
     Friend Function GetFile(ByVal FullName As String) As String
-        Return Mid(FullName, InStrRev(FullName, "\") + 1)
+        Return Mid(FullName, InStrRev(Replace(FullName, "/", "\"), "\") + 1)
     End Function
 
     ' Header on one line
