@@ -500,6 +500,9 @@ Partial Public Class OutlookForm
 				MyView = Outl.MyCiphersList.DataV
 				MyGrid = Outl.MyCiphersList.DataGrid1
 			Case "CALLEDFROMCOMPETITORS"
+				MyArrayDesc = Outl.MyCompetitorsList.ArrayFormatGrid
+				MyView = Outl.MyCompetitorsList.DataV
+				MyGrid = Outl.MyCompetitorsList.DataGrid1
 			Case "CALLEDFROMUSERS"
 				MyArrayDesc = Outl.MyUsersList.ArrayFormatGrid
 				MyView = Outl.MyUsersList.DataV
