@@ -228,7 +228,7 @@ Namespace Global.TD.SandBar
         Inherits ToolStrip
         Public Shadows ReadOnly Items As ToolbarItemCollection
         Public Guid As Guid
-        Public Movable, Resizable, Closable, Stretch, DrawActionsButton, AddRemoveButtonsVisible As Boolean
+        Public Movable, Resizable, Closable, DrawActionsButton, AddRemoveButtonsVisible As Boolean
         Public AllowVerticalDock, AllowHorizontalDock As Boolean
         Public DockLine As Integer
         Public Sub New()

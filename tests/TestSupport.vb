@@ -14,7 +14,7 @@ Public Module TestSupport
     Private ReadOnly Handled As New List(Of Form)
 
     Public Function RepoFile(ByVal Name As String) As String
-        Dim Folder As String = Path.GetDirectoryName(GetType(TestSupport).Assembly.Location)
+        Dim Folder As String = Path.GetDirectoryName(New Uri(GetType(TestSupport).Assembly.CodeBase).LocalPath) ' the runner may run a shadow copy
         While Not File.Exists(Path.Combine(Folder, "src/schema.sql"))
             Folder = Path.GetDirectoryName(Folder)
         End While
