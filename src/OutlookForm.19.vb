@@ -463,7 +463,7 @@ Partial Public Class OutlookForm
         '***************************************************************************
         If Not PositionsAleadySet Then
             'Chargement des positions
-            SQLQueryTemp = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Projects Monitor\ColumnsPositions.inf"
+            SQLQueryTemp = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Projects Monitor\ColumnsPositions.inf"
             ' Dir returns an empty string when the file does not exist, which sends the code
             ' straight to the defaults.
             If Dir(SQLQueryTemp) <> "" Then
@@ -485,7 +485,7 @@ Partial Public Class OutlookForm
             End If
 
             'Chargement des largeurs
-            SQLQueryTemp = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Projects Monitor\ColumnsWidths.inf"
+            SQLQueryTemp = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Projects Monitor\ColumnsWidths.inf"
             If Dir(SQLQueryTemp) <> "" Then
                 Try
                     Hdl = New System.IO.StreamReader(SQLQueryTemp)
@@ -714,6 +714,8 @@ Partial Public Class OutlookForm
             ' A new view is made on every reload, so no filter from before the reload carries
             ' over.
             dvQUO = New DataView(TableQuotation)
+            ' Read-only list: without a new row an empty list can take the focus.
+            dvQUO.AllowNew = False
             dvQUO.RowFilter = ""
 
             'Alimentation du dataGrid'

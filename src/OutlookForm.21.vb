@@ -28,7 +28,7 @@ Partial Public Class OutlookForm
         Dim mysqltreeDta As New MySqlDataAdapter
         Dim mysqltreeDt As New DataTable
 
-        Dim competitors As String
+        Dim competitors, attribution As String
 
         Dim Rowselected As Integer
 
@@ -150,6 +150,7 @@ Partial Public Class OutlookForm
                 NumberArchitect.Text = ""
                 NumberDesigner.Text = ""
                 NumberWhoGotIt.Text = ""
+                NumberCost.Text = ""
 
                 CipherQuote.Text = ""
                 CostQuote.Text = ""
@@ -250,6 +251,11 @@ Partial Public Class OutlookForm
                                         NumberWhoGotIt.Text = ""
                                     End Try
                                     Try
+                                        NumberCost.Text = Format(dv.Item(0).Row("quo_lastcostengnumber"), "0")
+                                    Catch ex As Exception
+                                        NumberCost.Text = ""
+                                    End Try
+                                    Try
                                         ' A missing or null contact id becomes 0. Later, 0 means
                                         ' "select the first contact" instead of searching for an
                                         ' id.
@@ -274,9 +280,8 @@ Partial Public Class OutlookForm
                                     End Try
 
                                     Try
-                                        ' This database value is overwritten from grid column 20
-                                        ' further down. The competitor list is built from the grid
-                                        ' value, not from this one.
+                                        ' The competitor list at the end is built from this
+                                        ' database value.
                                         competitors = dv.Item(0).Row("quo_competitors")
                                     Catch ex As Exception
                                         competitors = ""
@@ -457,18 +462,18 @@ Partial Public Class OutlookForm
                                         ComboResult.Text = DataGrid1(DataGrid1.CurrentRowIndex, ArrayQUO(11).Position)
                                     End If
                                     ComboRevision.Text = DataGrid1(DataGrid1.CurrentRowIndex, ArrayQUO(8).Position)
-                                    competitors = DataGrid1(DataGrid1.CurrentRowIndex, ArrayQUO(20).Position)
+                                    attribution = DataGrid1(DataGrid1.CurrentRowIndex, ArrayQUO(20).Position)
                                     ' "Not studied" is tested before the result, so a quote that
                                     ' was not studied always shows the not-studied reasons,
                                     ' whatever its result.
                                     If UCase(ComboStudy.Text) = "NON" Then
                                         ' Index 0 is selected before matching; this throws if the
                                         ' list is empty. An item is chosen when its start equals
-                                        ' the competitors text, ignoring case. When that text is
+                                        ' the attribution text, ignoring case. When that text is
                                         ' empty, Left(…,0) matches the first item.
                                         ComboReasonNotStudied.SelectedIndex = 0
                                         For j As Integer = 0 To ComboReasonNotStudied.Items.Count - 1
-                                            If UCase(Strings.Left(ComboReasonNotStudied.Items(j), Len(competitors))) = UCase(competitors) Then
+                                            If UCase(Strings.Left(ComboReasonNotStudied.Items(j), Len(attribution))) = UCase(attribution) Then
                                                 ComboReasonNotStudied.SelectedIndex = j
                                                 Exit For
                                             End If
@@ -480,7 +485,7 @@ Partial Public Class OutlookForm
                                     ElseIf ComboResult.Text = "gagné" Then
                                         ComboReasonWon.SelectedIndex = 0
                                         For j As Integer = 0 To ComboReasonWon.Items.Count - 1
-                                            If UCase(Strings.Left(ComboReasonWon.Items(j), Len(competitors))) = UCase(competitors) Then
+                                            If UCase(Strings.Left(ComboReasonWon.Items(j), Len(attribution))) = UCase(attribution) Then
                                                 ComboReasonWon.SelectedIndex = j
                                                 Exit For
                                             End If
@@ -492,7 +497,7 @@ Partial Public Class OutlookForm
                                     ElseIf ComboResult.Text = "sans suite" Then
                                         ComboReasonNoFuture.SelectedIndex = 0
                                         For j As Integer = 0 To ComboReasonNoFuture.Items.Count - 1
-                                            If UCase(Strings.Left(ComboReasonNoFuture.Items(j), Len(competitors))) = UCase(competitors) Then
+                                            If UCase(Strings.Left(ComboReasonNoFuture.Items(j), Len(attribution))) = UCase(attribution) Then
                                                 ComboReasonNoFuture.SelectedIndex = j
                                                 Exit For
                                             End If
@@ -506,7 +511,7 @@ Partial Public Class OutlookForm
                                         ' lost reasons.
                                         Comboreasonlost.SelectedIndex = 0
                                         For j As Integer = 0 To Comboreasonlost.Items.Count - 1
-                                            If UCase(Strings.Left(Comboreasonlost.Items(j), Len(competitors))) = UCase(competitors) Then
+                                            If UCase(Strings.Left(Comboreasonlost.Items(j), Len(attribution))) = UCase(attribution) Then
                                                 Comboreasonlost.SelectedIndex = j
                                                 Exit For
                                             End If
@@ -746,10 +751,10 @@ Partial Public Class OutlookForm
 
 
                     ' Locked projects disable New, Delete and Modifier together; unlocked ones
-                    ' re-enable only New and Delete.
+                    ' re-enable New, and Delete when the list has a project.
                     If GLB_LOCKPROJECTS = False Then
                         ButtonNew.Enabled = True
-                        ButtonDelete.Enabled = True
+                        ButtonDelete.Enabled = dvQUO.Count > 0
                     Else
                         ButtonNew.Enabled = False
                         ButtonDelete.Enabled = False

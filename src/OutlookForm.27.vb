@@ -40,6 +40,9 @@ Partial Public Class OutlookForm
             ' ordering. The row filter is cleared here and set again by ApplyFilter.
             ord = dvQUO.Sort
             dvQUO = New DataView(dtQUOentr)
+            ' Read-only list: without a new row an empty list can take the focus.
+            dvQUO.AllowNew = False
+            FullWasCalculated = False
             dvQUO.RowFilter = ""
             dvQUO.Sort = ord
             DataGrid1.DataSource = dvQUO
@@ -391,6 +394,7 @@ Partial Public Class OutlookForm
 
             ' 0 means the form holds no stored project yet.
             CurrentEstimNum = 0
+            LastQUONumber = ""
 
             ' The comparison ignores case and surrounding spaces. Only the "Manuel" mode lets the
             ' user type the number; every other value, known or not, leaves the field locked.
@@ -472,7 +476,7 @@ Partial Public Class OutlookForm
 
             If answer = MsgBoxResult.Yes Then
                 ComboStudy.Text = "non"
-                ComboKindAO.Text = "privé"
+                ComboKindAO.SelectedIndex = ComboKindAO.FindString("privé" & Space(150))
                 ComboResult.Text = "perdu"
 
                 Comboreasonlost.Text = ""
@@ -534,6 +538,7 @@ Partial Public Class OutlookForm
                 NumberArchitect.Text = "0"
                 NumberDesigner.Text = "0"
                 NumberWhoGotIt.Text = "0"
+                NumberCost.Text = "0"
             End If
 
             CurrentEstimNum = 0

@@ -63,10 +63,14 @@ Public Module TestSupport
         Return Main
     End Function
 
-    ' Opens the session as the program does from Fichier > Connexion, behind the licence check: Panel4 shown.
-    Public Sub Login(ByVal Main As OutlookForm, ByVal UserLogin As String, ByVal Password As String)
+    ' Opens the session as the program does from Fichier > Connexion, behind the licence check: Panel4 shown (Panel1,
+    ' its container, is hidden until connected).
+    ' Later answers the dialogs the login opens next (the branch chooser).
+    Public Sub Login(ByVal Main As OutlookForm, ByVal UserLogin As String, ByVal Password As String, ParamArray Later() As Action(Of Form))
+        Main.Panel1.Visible = True
         Main.Panel4.Visible = True
         Answer(Sub(f) Fill(f, UserLogin, Password))
+        Array.ForEach(Later, AddressOf Answer)
         Activate(Main.MNUConnect)
     End Sub
 
@@ -122,6 +126,13 @@ Public Module TestSupport
         Return If(Field Is Nothing, Nothing, CStr(Field.GetValue(Box)))
     End Function
 
+    ' Answers a file dialog (OpenFileDialog's form under Mono) as a user does: types the full name and clicks Ouvrir.
+    Public Sub ChooseFile(ByVal Box As Form, ByVal FileName As String)
+        Dim Dialog As Object = Box.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Box)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), ComboBox).Text = FileName
+        Box.AcceptButton.PerformClick()
+    End Sub
+
     ' Answers a message box with one of its buttons.
     Public Sub Reply(ByVal Box As Form, ByVal Result As DialogResult)
         Box.DialogResult = Result
@@ -134,7 +145,8 @@ Public Module TestSupport
                 Dim Text As String = MessageText(f)
                 If Text IsNot Nothing Then Messages.Add(Text)
                 If Answers.Count > 0 Then
-                    Answers.Dequeue()(f)
+                    ' Run after this tick: under Mono a timer does not tick while its Tick runs, and the answer may open a dialog
+                    f.BeginInvoke(Answers.Dequeue(), f)
                 ElseIf Text IsNot Nothing Then
                     Reply(f, DialogResult.OK)
                 End If
