@@ -178,10 +178,10 @@ Public Class Admin
         GLB_LinksOrDocuments = ComboBox8.SelectedIndex
         ' The columns and decimals are laid out at login: the caller then closes the session
         GLB_MustRepaintList = (CheckBox1.Checked <> GLB_ShowExtendedFields) Or (ComboBox9.SelectedIndex + 1 <> GLB_RoundedLevel)
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -132,11 +132,11 @@ Public Class Connect
             MsgBox("Impossible d'inscrire le fichier : " + Fichier + " !", MsgBoxStyle.Critical, "")
         End Try
 
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cabutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cabutton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub CheckBox2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged

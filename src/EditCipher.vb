@@ -37,7 +37,7 @@ Public Class EditCipher
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -93,7 +93,7 @@ Public Class EditCipher
 
         SharedString14 = ""
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 

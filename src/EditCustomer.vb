@@ -74,7 +74,7 @@ Public Class EditCustomer
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -217,7 +217,7 @@ Public Class EditCustomer
                             ClickedText = "Le numéro de client : " & Trim(TextBox23.Text) & " existe déjà dans la liste des clients !"
                             MsgBox(ClickedText, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Numéro de client existant")
                         Case "FOREMEN"
-                            ClickedText = "Le numéro d'intervenant : " & Trim(TextBox23.Text) & " existe déjà dans la liste des concurrents !"
+                            ClickedText = "Le numéro d'intervenant : " & Trim(TextBox23.Text) & " existe déjà dans la liste des intervenants !"
                             MsgBox(ClickedText, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "Numéro d'intervenant existant")
                     End Select
 
@@ -247,7 +247,7 @@ Public Class EditCustomer
 
         SharedString14 = ""
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -392,13 +392,15 @@ Public Class EditCustomer
         Dim MyCommand As New MySql.Data.MySqlClient.MySqlCommand
         Dim MyDataAdapter As New MySql.Data.MySqlClient.MySqlDataAdapter
         Dim MyDataTable As New DataTable
+        ' Field prefix of the contact table of the record's kind
+        Dim P As String = IIf(SharedString8 = "FOREMEN", "forfor", "forcus")
 
         If Outl.ConnectionOpen(True) Then
 
             MyCommand.Connection = Slave()
             ' The index comes from the last 15 characters of the list entry built in
             ' FillCustomersContactsList.
-            MyCommand.CommandText = "SELECT * FROM contactsincustomer WHERE forcus_index = " & Format(CType(Trim(Microsoft.VisualBasic.Right(CType(ListBox5.SelectedItem, String), 15)), Integer), "0")
+            MyCommand.CommandText = "SELECT * FROM " & IIf(P = "forfor", "contactsinforeman", "contactsincustomer") & " WHERE " & P & "_index = " & Format(CType(Trim(Microsoft.VisualBasic.Right(CType(ListBox5.SelectedItem, String), 15)), Integer), "0")
 
             MyDataAdapter.SelectCommand = MyCommand
 
@@ -407,11 +409,11 @@ Public Class EditCustomer
 
             If Dvw.Count > 0 Then
 
-                TextBox14.Text = CType((Dvw(0).Row.Item("forcus_contact_name")), String)
-                TextBox18.Text = CType((Dvw(0).Row.Item("forcus_telephone")), String)
-                TextBox19.Text = CType((Dvw(0).Row.Item("forcus_telefax")), String)
-                TextBox20.Text = CType((Dvw(0).Row.Item("forcus_email")), String)
-                TextBox25.Text = CType((Dvw(0).Row.Item("forcus_comment")), String)
+                TextBox14.Text = CType((Dvw(0).Row.Item(P & "_contact_name")), String)
+                TextBox18.Text = CType((Dvw(0).Row.Item(P & "_telephone")), String)
+                TextBox19.Text = CType((Dvw(0).Row.Item(P & "_telefax")), String)
+                TextBox20.Text = CType((Dvw(0).Row.Item(P & "_email")), String)
+                TextBox25.Text = CType((Dvw(0).Row.Item(P & "_comment")), String)
 
                 ComboBox4.Text = "Monsieur"
 
@@ -423,7 +425,7 @@ Public Class EditCustomer
 
                 ' A NULL gender makes the cast throw, and the form then falls back to "Monsieur".
                 Try
-                    ComboBox4.Text = CType((Dvw(0).Row.Item("forcus_gender")), String)
+                    ComboBox4.Text = CType((Dvw(0).Row.Item(P & "_gender")), String)
                 Catch
                     ComboBox4.Text = "Monsieur"
                 End Try
@@ -504,8 +506,11 @@ Public Class EditCustomer
                     MyDataTable.Rows.Clear()
                     MyCommand.Connection = Master()
                     ' Any estimates row that refers to this contact through quo_contactincustomer
-                    ' blocks the deletion.
+                    ' (an intervenant's: as maître d'oeuvre, architecte or bureau d'études) blocks
+                    ' the deletion.
                     MyCommand.CommandText = "SELECT quo_index FROM estimates WHERE quo_contactincustomer = " & Format(CLA, "0")
+                    MyCommand.Parameters.AddWithValue("?cla", CLA)
+                    If SharedString8 = "FOREMEN" Then MyCommand.CommandText = "SELECT quo_index FROM estimates WHERE ?cla IN (quo_contactinforeman,quo_contactinbe,quo_contactininge)"
 
                     MyDataAdapter.SelectCommand = MyCommand
 
@@ -530,6 +535,7 @@ HelpMeGod:
                 If GoAheadDeleting Then
 
                     MyCommand.CommandText = "DELETE FROM contactsincustomer WHERE forcus_index = " & Format(CLA, "0")
+                    If SharedString8 = "FOREMEN" Then MyCommand.CommandText = "DELETE FROM contactsinforeman WHERE forfor_index = ?cla"
 
                     Try
                         MyCommand.Connection = Master()

@@ -65,7 +65,7 @@ Public Class EditUser
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 
@@ -131,7 +131,7 @@ Public Class EditUser
 
         SharedString14 = ""
 
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 

@@ -22,10 +22,10 @@ Public Class Hierarchie
             SharedString3 = "OKLOCK"
         End If
 
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cabutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cabutton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -40,13 +40,13 @@ Public Class PasswordForm
             End If
             GLB_Password = NewPassword
             MsgBox("Le mot de passe a été modifié.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Mot de passe modifié")
-            Me.Dispose()
+            Me.Close()
         Else
             Outl.CloseTheConnection()
         End If
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class
