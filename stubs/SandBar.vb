@@ -151,9 +151,14 @@ Namespace Global.TD.SandBar
             End Get
             Set(ByVal Value As MenuButtonItem)
                 _BuddyMenu = Value
-                If Text = "" And Not Value Is Nothing Then StripItem.Text = Value.Text
+                AddHandler Value.StripItem.TextChanged, AddressOf BuddyTextChanged
+                BuddyTextChanged(Value, EventArgs.Empty)
             End Set
         End Property
+
+        Private Sub BuddyTextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If Text = "" Then StripItem.Text = _BuddyMenu.Text
+        End Sub
 
         Protected Overrides Sub ItemClicked(ByVal sender As Object, ByVal e As EventArgs)
             RaiseActivate()
