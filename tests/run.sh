@@ -12,7 +12,7 @@ trap 'kill $xvfb' EXIT
 sleep 1
 export DISPLAY=$display MONO_IOMAP=all HOME=$PWD/tests/bin/home
 mkdir -p "$HOME"
-mono "$runner" tests/bin/Debug/net48/PM.Tests.dll -parallel none "$@" 2>&1 | tee tests/bin/result.txt
+timeout 1800 mono "$runner" tests/bin/Debug/net48/PM.Tests.dll -parallel none "$@" 2>&1 | tee tests/bin/result.txt
 rc=${PIPESTATUS[0]}
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' tests/bin/result.txt |
   awk '{ print "Tests: " $1 - $2 - $3 - $4 " passed, " $2 + $3 " failed, " $4 " skipped" }'
