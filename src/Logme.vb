@@ -51,10 +51,10 @@ Public Class Logme
             MsgBox("Impossible d'inscrire le fichier : " + Fichier + " !", MsgBoxStyle.Critical, "")
         End Try
 
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cabutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cabutton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -121,7 +121,7 @@ Partial Public Class OutlookForm
         ' The extended block is only appended when extended fields are shown. Files saved without
         ' it still load, because the reader resets those fields first.
         If GLB_ShowExtendedFields Then
-            sw.WriteLine(OrderBox.Text)
+            sw.WriteLine(fltOrder.Text)
 
             sw.WriteLine(Fix(fltlowdateorder.Value.ToOADate))
             sw.WriteLine(Fix(fltupdateorder.Value.ToOADate))
@@ -372,7 +372,7 @@ Partial Public Class OutlookForm
 
             Buffer = ""
             Buffer = MyReader.ReadLine
-            Me.XfltCostEng.Text = Trim(Buffer)
+            Me.CombofltCostEng.Text = Trim(Buffer)
 
             ' At end of file ReadLine gives Nothing, and Nothing compares equal to 0. A file
             ' without this line therefore falls back to the 2000–2059 default.
@@ -396,7 +396,7 @@ Partial Public Class OutlookForm
             ' keep the previous filter's values.
             fltLowAmountOrder.Text = Format(-999999999999, "#,##0")
             fltUpAmountOrder.Text = Format(999999999999, "#,##0")
-            OrderBox.Text = ""
+            fltOrder.Text = ""
             fltlowdateorder.Value = CDate("January 1, 2000")
             fltupdateorder.Value = CDate("December 31, 2059")
             fltcodeTic.Text = ""
@@ -412,7 +412,7 @@ Partial Public Class OutlookForm
                 Try
                     Buffer = ""
                     Buffer = MyReader.ReadLine
-                    OrderBox.Text = Buffer
+                    fltOrder.Text = Buffer
 
                     Buffer = "0"
                     Buffer = MyReader.ReadLine

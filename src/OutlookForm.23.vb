@@ -8,12 +8,13 @@ Partial Public Class OutlookForm
 
     Friend Sub SetDefaultValuesInFilter()
         ' With no branch set, the owner filter stays blank. Otherwise it starts at the current
-        ' user's name.
+        ' user's group, label and key.
         If GLB_MyBranch = "" Then
             ComboFltOwner.Text = ""
         Else
-            ComboFltOwner.Text = GLB_Name
+            ComboFltOwner.Text = GLB_MyBranchName
         End If
+        XFltOwner.Text = GLB_MyBranch
 
         FltNumEstimate.Text = ""
         Combofltcustomer.Text = ""

@@ -283,7 +283,7 @@ Partial Public Class OutlookForm
                             Mid(StrTemp, Ind1, 1) = "%"
                         End If
                     Next
-                    TSamp(Pos) = "[quo_lastcostengnumber] like '%(" & StrTemp & "%'"
+                    TSamp(Pos) = "[quo_lastcostengnumber] like '" & StrTemp & "'"
 
                 End If
                 Pos += 1
@@ -317,22 +317,22 @@ Partial Public Class OutlookForm
             End If
 
             If Trim(FltCus.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactincustomer] = '" & Trim(FltCus.Text) & "'"
+                TSamp(Pos) = "[quo_contactincustomer] = '" & Trim(VB.Left(FltCus.Text, 100)) & "'"
                 Pos += 1
             End If
 
             If Trim(FltFor.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactinforeman] = '" & Trim(FltFor.Text) & "'"
+                TSamp(Pos) = "[quo_contactinforeman] = '" & Trim(VB.Left(FltFor.Text, 100)) & "'"
                 Pos += 1
             End If
 
             If Trim(FltBe.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactinbe] = '" & Trim(FltBe.Text) & "'"
+                TSamp(Pos) = "[quo_contactinbe] = '" & Trim(VB.Left(FltBe.Text, 100)) & "'"
                 Pos += 1
             End If
 
             If Trim(FltInge.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactininge] = '" & Trim(FltInge.Text) & "'"
+                TSamp(Pos) = "[quo_contactininge] = '" & Trim(VB.Left(FltInge.Text, 100)) & "'"
                 Pos += 1
             End If
 
@@ -426,11 +426,6 @@ Partial Public Class OutlookForm
                 For Ind1 = 1 To ListFltResult.Items.Count - 1
                     If ListFltResult.GetItemChecked(Ind1) = True Then
                         StrTemp = Trim(VB.Left(ListFltResult.GetItemText(ListFltResult.Items.Item(Ind1)), 100))
-                        ' Here "non spécifié" is matched as the stored value 'N/A', not as an
-                        ' empty string.
-                        If StrTemp = "non spécifié" Then
-                            StrTemp = "N/A"
-                        End If
                         If StrFilter2 = "" Then
                             StrFilter2 = "[quo_lastresult] = '" & StrTemp & "'"
                         Else

@@ -81,7 +81,7 @@ Partial Public Class OutlookForm
         If Not NoSelection Then
             ' Display2 turns True if any grid row is selected. The search goes forward from the
             ' current row, then backward from the row above it, and stops at the first hit.
-            If currentcell < dvQUO.Count - 1 Then
+            If currentcell > -1 And currentcell < dvQUO.Count Then
                 For SelRow = currentcell To dvQUO.Count - 1
                     If Me.DataGrid1.IsSelected(SelRow) Then
                         Display2 = True
@@ -401,7 +401,7 @@ Partial Public Class OutlookForm
 
                                 End If
 
-                            Case "N/A"
+                            Case "non spécifié"
                                 'This quotation is not applicable
                                 ProjectsNAs = ProjectsNAs + 1
                                 If Not SeveralCurrencypasToDo Then

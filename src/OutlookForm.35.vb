@@ -28,12 +28,12 @@ Partial Public Class OutlookForm
     Private Sub DataGrid1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGrid1.DragDrop
 
         Dim HtInfo As DataGrid.HitTestInfo
-        HtInfo = DataGrid1.HitTest(e.X, e.Y)
+        HtInfo = DataGrid1.HitTest(DataGrid1.PointToClient(New Point(e.X, e.Y)))
         ' This is the display slot under the drop point. ReArrangeColumns uses it as the
         ' destination.
         SharedTargetedColumn = HtInfo.Column
 
-        ReArrangeColumns()
+        If SharedTargetedColumn > -1 Then ReArrangeColumns()
     End Sub
     ''' <summary>
     ''' Every display slot from 0 up to the last one must be held by exactly one field. Without

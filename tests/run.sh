@@ -9,7 +9,7 @@ display=:$((90 + RANDOM % 100))
 Xvfb $display -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xvfb=$!
 trap 'kill $xvfb' EXIT
-sleep 1
+while [ ! -e /tmp/.X11-unix/X${display#:} ]; do sleep 0.2; done
 export DISPLAY=$display MONO_IOMAP=all HOME=$PWD/tests/bin/home
 mkdir -p "$HOME"
 timeout 1800 mono "$runner" tests/bin/Debug/net48/PM.Tests.dll -parallel none "$@" 2>&1 | tee tests/bin/result.txt
