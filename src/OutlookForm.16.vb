@@ -663,13 +663,13 @@ Partial Public Class OutlookForm
                                     mytable2.Rows.Clear()
                                     mycommand2.CommandText = "SELECT * FROM userstree WHERE treeus_index=?owner"
                                     mycommand2.Parameters.Clear()
-                                    mycommand2.Parameters.AddWithValue("?owner", Mid(GLB_MyBranch, z, 4))
+                                    mycommand2.Parameters.AddWithValue("?owner", VB.Left(GLB_MyBranch, z - 1))
                                     myadapter2.SelectCommand = mycommand2
                                     myadapter2.Fill(mytable2)
                                     counter = counter + 1
                                     If mytable2.Rows.Count > 0 Then
                                         view2 = New DataView(mytable2)
-                                        hierarchyDialog.ListBox1.Items.Add(Trim(view2(0).Row.Item("treeus_label")) & " (Visualisation seule)" & Space(150) & Mid(GLB_MyBranch, z, 4))
+                                        hierarchyDialog.ListBox1.Items.Add(Trim(view2(0).Row.Item("treeus_label")) & " (Visualisation seule)" & Space(150) & VB.Left(GLB_MyBranch, z - 1))
                                     End If
                                     If GLB_myViewRights > 1 Then
                                         If counter >= GLB_myViewRights Then

@@ -136,15 +136,15 @@ Partial Public Class OutlookForm
         Connect.ShowDialog()
 
         If SharedString1 <> "" And SharedString2 <> "" Then
+            If Trim(UCase(SharedString5)) = Trim(UCase("masterdatabase")) Then
+                MsgBox("La base de données ne peut en aucun cas s'appeler 'MasterDatabase' car il s'agit d'un mot réservé de Projects Monitor !", 16, "")
+                Exit Sub
+            End If
+
             Remote_Address = SharedString1
             Remote_Login = SharedString2
             Remote_Password = SharedString3
             Remote_Database = SharedString5
-
-            If Trim(UCase(Remote_Database)) = Trim(UCase("masterdatabase")) Then
-                MsgBox("La base de données ne peut en aucun cas s'appeler 'MasterDatabase' car il s'agit d'un mot réservé de Projects Monitor !", 16, "")
-                Exit Sub
-            End If
 
             Remote_SlaveAddress = SharedString6
             Remote_LoginSlave = SharedString7
@@ -485,7 +485,7 @@ Partial Public Class OutlookForm
                 BufStr = Trim(Str1.ReadLine())
 
                 If BufStr <> "" Then
-                    NumRequest(Cible) = NumRequest(Cible) & BufStr
+                    NumRequest(Cible) = NumRequest(Cible) & BufStr & " "
                     x = Cible
                     If VB.Right(BufStr, 1) = ";" Then
                         Cible = Cible + 1

@@ -52,6 +52,7 @@ Public Module TestSupport
     Public Function MainForm() As OutlookForm
         Messages.Clear()
         Answers.Clear()
+        GLB_MyBranch = ""   ' as at a program start: the form's Load sets the owner filter from it
         Dim Main As New OutlookForm
         Main.Show()
         Application.DoEvents()
