@@ -65,6 +65,7 @@ Namespace Global.TD.SandBar
             Set(ByVal Value As Boolean)
                 _Visible = Value
                 StripItem.Available = Value
+                If TypeOf StripItem Is ToolStripControlHost Then CType(StripItem, ToolStripControlHost).Control.Visible = Value
                 Separator.Available = Value And _BeginGroup
             End Set
         End Property
@@ -141,10 +142,28 @@ Namespace Global.TD.SandBar
         Private _BuddyMenu As MenuButtonItem
         Public Sub New()
             MyBase.New(New ToolStripButton)
-            StripItem.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
+            AddHandler StripItem.OwnerChanged, AddressOf ShowImageOrText
         End Sub
 
-        ' A button with no text of its own shows its buddy's.
+        ' A button with no text of its own shows only its image when its bar has an image list, else its buddy's text.
+        Private Sub ShowImageOrText(ByVal sender As Object, ByVal e As EventArgs)
+            Dim Owner As ToolStrip = StripItem.Owner
+            Dim ImageOnly As Boolean = Text = "" AndAlso ImageIndex >= 0 AndAlso Not Owner Is Nothing AndAlso Not Owner.ImageList Is Nothing
+            StripItem.DisplayStyle = If(ImageOnly, ToolStripItemDisplayStyle.Image, ToolStripItemDisplayStyle.ImageAndText)
+            StripItem.AutoSize = Not ImageOnly
+            If ImageOnly Then StripItem.Size = New Size(23, 22)
+        End Sub
+
+        Public Shadows Property ImageIndex() As Integer
+            Get
+                Return MyBase.ImageIndex
+            End Get
+            Set(ByVal Value As Integer)
+                MyBase.ImageIndex = Value
+                ShowImageOrText(Me, EventArgs.Empty)
+            End Set
+        End Property
+
         Public Property BuddyMenu() As MenuButtonItem
             Get
                 Return _BuddyMenu
