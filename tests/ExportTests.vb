@@ -3,6 +3,7 @@
 Imports System.IO
 
 Public Class ExportTests
+    Inherits FormTest
 
     ' A session (a user without branch: every right) on a base with a customer and the given rows.
     Private Function Session(ParamArray Sql() As String) As OutlookForm

@@ -2,6 +2,7 @@
 Imports System.Drawing
 
 Public Class FiltersTests
+    Inherits FormTest
 
     ' A user of the group "Agence Nord" on a base with three projects of that group; the Filtres panel shown.
     '   P-1: Dupont (C12), contact Ann, gagné, 1000 EUR, answer 2020, responsable d'études Martin, order reçue.

@@ -1,5 +1,6 @@
 ' The projects panel: browse, create, modify, cancel, delete, numbering, field rules and the parties put into a project.
 Public Class ProjectsTests
+    Inherits FormTest
 
     ' A user session (rules and settings are read at login) on a base with one customer, competitor and cost engineer.
     Private Function Session(ParamArray Sql() As String) As OutlookForm

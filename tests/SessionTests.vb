@@ -2,6 +2,7 @@
 ' Quick Devis, upgrade upload and download, SQL requests file).
 Imports System.IO
 Public Class SessionTests
+    Inherits FormTest
 
     Private Function AppData(ByVal Name As String) As String
         Return Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/" & Name

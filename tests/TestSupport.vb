@@ -12,6 +12,8 @@ Public Module TestSupport
     Private ReadOnly Answers As New Queue(Of Action(Of Form))
     Private WithEvents Watcher As Timer
     Private ReadOnly Handled As New List(Of Form)
+    Private ReadOnly Mains As New List(Of Form)
+    Private AnswerError As Exception
 
     Public Function RepoFile(ByVal Name As String) As String
         Dim Folder As String = Path.GetDirectoryName(New Uri(GetType(TestSupport).Assembly.CodeBase).LocalPath) ' the runner may run a shadow copy
@@ -54,6 +56,7 @@ Public Module TestSupport
         Answers.Clear()
         GLB_MyBranch = ""   ' as at a program start: the form's Load sets the owner filter from it
         Dim Main As New OutlookForm
+        Mains.Add(Main)
         Main.Show()
         Application.DoEvents()
         Remote_Address = "127.0.0.1"
@@ -147,7 +150,8 @@ Public Module TestSupport
                 If Text IsNot Nothing Then Messages.Add(Text)
                 If Answers.Count > 0 Then
                     ' Run after this tick: under Mono a timer does not tick while its Tick runs, and the answer may open a dialog
-                    f.BeginInvoke(Answers.Dequeue(), f)
+                    Dim Handler As Action(Of Form) = Answers.Dequeue()
+                    f.BeginInvoke(New MethodInvoker(Sub() Run(Handler, f)))
                 ElseIf Text IsNot Nothing Then
                     Reply(f, DialogResult.OK)
                 End If
@@ -155,4 +159,39 @@ Public Module TestSupport
             End If
         Next
     End Sub
+
+    ' An answer that fails closes its dialog, and the test fails at its end.
+    Private Sub Run(ByVal Handler As Action(Of Form), ByVal Dialog As Form)
+        Try
+            Handler(Dialog)
+        Catch ex As Exception
+            AnswerError = ex
+            Dialog.Close()
+        End Try
+    End Sub
+
+    Friend Sub DisposeForms()
+        Dim Forms As New List(Of Form)(Handled)
+        Forms.AddRange(Mains)
+        For Each f As Form In Application.OpenForms
+            Forms.Add(f)
+        Next
+        For Each f As Form In Forms
+            If Not f.IsDisposed Then f.Dispose()
+        Next
+        Handled.Clear()
+        Mains.Clear()
+        Dim Failed As Exception = AnswerError
+        AnswerError = Nothing
+        If Failed IsNot Nothing Then Throw New InvalidOperationException("Réponse à un dialogue en échec", Failed)
+    End Sub
 End Module
+
+' The test classes that show forms inherit it: after each test the forms it opened are disposed (Mono cannot finalize a
+' dialog left undisposed once its owner is gone), and an answer that failed fails the test.
+Public MustInherit Class FormTest
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DisposeForms()
+    End Sub
+End Class
