@@ -24,7 +24,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à supprimer des clients !", 64, "")
                     Exit Sub
                 End If
-            Case 1
+            Case 3
                 If Not GLB_CanDeleteCompetitors Then
                     MsgBox("Vous n'êtes pas autorisé à supprimer des concurrents !", 64, "")
                     Exit Sub
@@ -34,7 +34,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à supprimer des responsables d'affaires !", 64, "")
                     Exit Sub
                 End If
-            Case 3
+            Case 1
                 If Not GLB_CanDeleteForemen Then
                     MsgBox("Vous n'êtes pas autorisé à supprimer des intervants !", 64, "")
                     Exit Sub
@@ -142,11 +142,10 @@ Partial Public Class Customers
                                 MyDataAdapt.Fill(MyDataTable)
                                 If MyDataTable.Rows.Count > 0 Then IsUsed = True
                             Case 3
-                                ' Competitors are stored as a semicolon-separated list, so the id
-                                ' only matches between two semicolons. "%;12;%" matches 12 but not
-                                ' 112 or 120. An id at either end matches only if the list also
-                                ' starts and ends with a semicolon.
-                                MyCommand.CommandText = "SELECT quo_index FROM estimates WHERE quo_competitors LIKE '%;" & Format(ToDeleteRow, "0") & ";%'"
+                                ' Competitors are stored as a list "12;7;", so with a semicolon put
+                                ' in front the id only matches between two semicolons. "%;12;%"
+                                ' matches 12 but not 112 or 120.
+                                MyCommand.CommandText = "SELECT quo_index FROM estimates WHERE CONCAT(';', quo_competitors) LIKE '%;" & ToDeleteRow & ";%'"
                                 MyDataAdapt.SelectCommand = MyCommand
                                 MyDataAdapt.Fill(MyDataTable)
                                 If MyDataTable.Rows.Count > 0 Then IsUsed = True
@@ -309,6 +308,8 @@ Partial Public Class Customers
         XLXport()
     End Sub
     Private Sub NMNUCloseWindow_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMNUCloseWindow.Activate
+        ' Dispose raises no Closing event, so the window's state is stored here.
+        StoreWindowPositions()
         Me.Dispose()
     End Sub
     Private Sub NMnuNew_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMnuNew.Activate
@@ -334,7 +335,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à créer des catégories pour les clients !", 64, "")
                     Exit Sub
                 End If
-            Case 1
+            Case 3
                 If Not GLB_CanOrgCompetitors Then
                     MsgBox("Vous n'êtes pas autorisé à créer des catégories pour les concurrents !", 64, "")
                     Exit Sub
@@ -344,7 +345,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à créer des catégories pour les responsables d'affaires !", 64, "")
                     Exit Sub
                 End If
-            Case 3
+            Case 1
                 If Not GLB_CanOrgForemen Then
                     MsgBox("Vous n'êtes pas autorisé à créer des catégories pour les intervenants !", 64, "")
                     Exit Sub

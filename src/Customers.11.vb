@@ -126,7 +126,7 @@ Partial Public Class Customers
                     tmpNewCateg = TreeView1.SelectedNode
                     TreeView1.SelectedNode = tmpNewCateg.Parent
                     tmpCategName = Trim(tmpNewCateg.Tag)
-                    TreeView1.Nodes.Remove(tmpNewCateg)
+                    tmpNewCateg.Remove()
                     ' suprresion dans la table des catégories
                     If Outl.ConnectionOpen(False) Then
                         Dim cmd As New MySqlCommand

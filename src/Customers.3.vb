@@ -35,7 +35,7 @@ Partial Public Class Customers
         Dim PosFileName As String
 
         ' If there is a positioning file, use it to restore the window position and size
-        PosFileName = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Projects Monitor\Winpos" & Format(CalledFromForm, "00") & ".inf"
+        PosFileName = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Projects Monitor\Winpos" & Format(CalledFromForm, "00") & ".inf"
 
         ' Format(CalledFromForm, "00") keeps one file per list kind, for example "Winpos03.inf"
         ' for competitors. Dir returns an empty string when the file is absent, so a first run
@@ -64,6 +64,9 @@ Partial Public Class Customers
                     Me.Location = temppoint
                     tempsize = New Size(NewWidth, NewHeight)
                     Me.Size = tempsize
+                    ' The stored size is the one shown, already at the font's scale: scaled again at Load,
+                    ' the window would widen at each opening.
+                    Me.AutoScale = False
                 End If
 
             Catch ex As Exception

@@ -22,7 +22,7 @@ Partial Public Class Customers
                         Return
                     End If
                 End If
-            Case 1
+            Case 3
                 If Not GLB_CanCategorizeCompetitors Then
                     If Not e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
                         Return
@@ -40,7 +40,7 @@ Partial Public Class Customers
                         Return
                     End If
                 End If
-            Case 3
+            Case 1
                 If Not GLB_CanCategorizeForemen Then
                     If Not e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
                         Return

@@ -43,7 +43,7 @@ Partial Public Class Customers
                         MsgBox("Vous n'êtes pas autorisé à réorganiser l'arborescence des clients !", MsgBoxStyle.Information, "")
                         Exit Sub
                     End If
-                Case 1 '----------------------------------------------------------- Competitors
+                Case 3 '----------------------------------------------------------- Competitors
                     If GLB_CanOrgCompetitors Then
                     Else
                         MsgBox("Vous n'êtes pas autorisé à réorganiser l'arborescence des concurrents !", MsgBoxStyle.Information, "")
@@ -55,7 +55,7 @@ Partial Public Class Customers
                         MsgBox("Vous n'êtes pas autorisé à réorganiser l'arborescence des responsables d'affaires !", MsgBoxStyle.Information, "")
                         Exit Sub
                     End If
-                Case 3 '----------------------------------------------------------- Foremen
+                Case 1 '----------------------------------------------------------- Foremen
                     If GLB_CanOrgForemen Then
                     Else
                         MsgBox("Vous n'êtes pas autorisé à réorganiser l'arborescence des intervenants !", MsgBoxStyle.Information, "")
@@ -83,7 +83,7 @@ Partial Public Class Customers
                         MsgBox("Vous n'êtes pas autorisé affecter des catégories aux clients !", MsgBoxStyle.Information, "")
                         Exit Sub
                     End If
-                Case 1 '----------------------------------------------------------- Competitors
+                Case 3 '----------------------------------------------------------- Competitors
                     If GLB_CanCategorizeCompetitors Then
                     Else
                         MsgBox("Vous n'êtes pas autorisé à affecter des catégories aux concurrents !", MsgBoxStyle.Information, "")
@@ -95,7 +95,7 @@ Partial Public Class Customers
                         MsgBox("Vous n'êtes pas autorisé à affecter des catégories aux responsables d'affaires !", MsgBoxStyle.Information, "")
                         Exit Sub
                     End If
-                Case 3 '----------------------------------------------------------- Foremen
+                Case 1 '----------------------------------------------------------- Foremen
                     If GLB_CanCategorizeForemen Then
                     Else
                         MsgBox("Vous n'êtes pas autorisé à affecter des catégories aux intervants !", MsgBoxStyle.Information, "")
@@ -108,7 +108,7 @@ Partial Public Class Customers
                         Exit Sub
                     End If
                 Case 6 '----------------------------------------------------------- Cost Engineer
-                    If GLB_CanCategorizeCiphers Then
+                    If GLB_CanCategorizeCostEng Then
                     Else
                         MsgBox("Vous n'êtes pas autorisé à affecter des catégories aux responsables d'études !", MsgBoxStyle.Information, "")
                         Exit Sub

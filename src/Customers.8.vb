@@ -141,7 +141,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à modifier des clients !", 64)
                     Exit Sub
                 End If
-            Case 1  ' competitors
+            Case 3  ' competitors
                 If GLB_CanAlterCompetitors = False Then
                     MsgBox("Vous n'êtes pas autorisé à modifier des concurrents !", 64)
                     Exit Sub
@@ -151,7 +151,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à modifier des responsables d'affaires !", 64)
                     Exit Sub
                 End If
-            Case 3  ' foremen
+            Case 1  ' foremen
                 If GLB_CanAlterForemen = False Then
                     MsgBox("Vous n'êtes pas autorisé à modifier des intervants !", 64)
                     Exit Sub

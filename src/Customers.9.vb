@@ -15,7 +15,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à créer des clients !", MsgBoxStyle.Information, "")
                     Return
                 End If
-            Case 1
+            Case 3
                 If GLB_CanCreateCompetitors = False Then
                     MsgBox("Vous n'êtes pas autorisé à créer des concurrents !", MsgBoxStyle.Information, "")
                     Return
@@ -25,7 +25,7 @@ Partial Public Class Customers
                     MsgBox("Vous n'êtes pas autorisé à créer des responsables d'affaires !", MsgBoxStyle.Information, "")
                     Return
                 End If
-            Case 3
+            Case 1
                 If GLB_CanCreateForemen = False Then
                     MsgBox("Vous n'êtes pas autorisé à créer des intervants !", MsgBoxStyle.Information, "")
                     Return
@@ -322,6 +322,14 @@ Partial Public Class Customers
 
         End If
 
+        ' The last category shown, reselected by PopulateTreeView at the next opening
+        Try
+            sw = New StreamWriter(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\Projects Monitor\Last" & Choose(CalledFromForm + 1, "Cus", "For", "Cip", "Com", "Use", "Use", "Cos") & ".INI", False)
+            sw.WriteLine(Trim(LastDisplayedNode.Tag))
+            sw.Close()
+        Catch ex As Exception
+
+        End Try
 
     End Sub
 End Class

@@ -5,6 +5,7 @@ Public Class SessionTests
     Inherits FormTest
 
     Private Function AppData(ByVal Name As String) As String
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Projects Monitor")
         Return Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/" & Name
     End Function
 

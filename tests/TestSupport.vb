@@ -181,6 +181,10 @@ Public Module TestSupport
         Next
         Handled.Clear()
         Mains.Clear()
+        ' The fonts of the disposed forms are freed now, while no form is being built: the native font library is not
+        ' safe to use from the finalizer thread and the form's thread at once.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Dim Failed As Exception = AnswerError
         AnswerError = Nothing
         If Failed IsNot Nothing Then Throw New InvalidOperationException("Réponse à un dialogue en échec", Failed)
