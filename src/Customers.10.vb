@@ -308,9 +308,7 @@ Partial Public Class Customers
         XLXport()
     End Sub
     Private Sub NMNUCloseWindow_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMNUCloseWindow.Activate
-        ' Dispose raises no Closing event, so the window's state is stored here.
-        StoreWindowPositions()
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub NMnuNew_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMnuNew.Activate
         NewRow()

@@ -137,9 +137,10 @@ Public Class ListsTests
         Assert.Equal(0, Root.Nodes.Count)
     End Sub
 
-    ' Outils > Utilisateurs (modal): the scope combo "Branche seule" shows the users outside any group, then one is deleted.
+    ' Outils > Utilisateurs (modal): the scope combo "Branche seule" shows the users outside any group, then one is deleted;
+    ' "Fermer la fenêtre" stores the window's position and gives back a main window that answers.
     <Fact>
-    Public Sub UsersListScopedThenAUserDeleted()
+    Public Sub UsersListScopedThenAUserDeletedThenClosed()
         Dim Main As OutlookForm = Session("CHEF", "INSERT INTO userstree (treeus_index, treeus_label) VALUES ('0001', 'Agence')",
             "INSERT INTO databaseusers (us_login, us_username, us_whoownlevel1) VALUES ('BOB', 'Bob', '0001')")
         Dim Shown As New List(Of Integer)
@@ -153,11 +154,15 @@ Public Class ListsTests
                    Answer(Sub(b) Reply(b, DialogResult.OK))
                    Activate(List.NMnuDelete)
                    Shown.Add(List.DataV.Count)
-                   f.Close()
+                   Activate(List.NMNUCloseWindow)
                End Sub)
+        Dim PosFile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/Projects Monitor/Winpos04.inf"
+        File.Delete(PosFile)
         Activate(Main.MNUUsers)
         Assert.Equal({1, 2, 1}, Shown)
         Assert.Equal("CHEF", Query("SELECT GROUP_CONCAT(us_login) FROM databaseusers"))
+        Assert.True(File.Exists(PosFile))
+        Assert.True(Main.Enabled)
     End Sub
 
     ' A click on a column header sorts on that column, the search then filters it (button or Enter), with its checks.
