@@ -584,7 +584,6 @@ Partial Public Class OutlookForm
             ' This is recorded before the empty-result check, so LastFilterApplied keeps the
             ' filter even when it matched nothing and the view is reset below.
             LastFilterApplied = TempFilter
-            DataGrid1.DataSource = dvQUO
 
             ' With an empty TempFilter, every row shows, so a zero count here can only mean no
             ' rows at all.
@@ -595,8 +594,11 @@ Partial Public Class OutlookForm
                     Me.Cursor = Cursors.Default
                     MsgBox("Aucun projet ne correspond au filtre !" & vbCrLf & vbCrLf & "Tous les projets vont être affichés.", 64, "Pas de projet correspondant !")
                 End If
+                ' Under Mono a grid bound to an empty view is lost when the view fills again
+                DataGrid1.DataSource = Nothing
                 MyDv2.RowFilter = ""
             End If
+            DataGrid1.DataSource = dvQUO
         End If
 
     End Sub
