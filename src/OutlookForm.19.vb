@@ -739,8 +739,9 @@ Partial Public Class OutlookForm
         'Repositions the datagrid on the last select row
         Try
             ' The saved row or column may no longer exist after the reload. Any failure is ignored
-            ' and the grid keeps its own current cell.
-            DataGrid1.CurrentCell = New DataGridCell(CurrentRow, CurrentCol)
+            ' and the grid keeps its own current cell. Under Mono, setting it on an empty grid
+            ' fails inside the grid and leaves it ignoring every later current cell.
+            If dvQUO.Count > 0 Then DataGrid1.CurrentCell = New DataGridCell(CurrentRow, CurrentCol)
         Catch ex As Exception
         End Try
 

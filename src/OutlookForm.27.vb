@@ -87,10 +87,10 @@ Partial Public Class OutlookForm
         Timer1.Enabled = False
 
 
-        ' Re-selects the remembered column on whatever row is now current. This fails harmlessly
-        ' when the grid is empty.
+        ' Re-selects the remembered column on whatever row is now current. Under Mono, setting it
+        ' on an empty grid fails inside the grid and leaves it ignoring every later current cell.
         Try
-            DataGrid1.CurrentCell = New DataGridCell(DataGrid1.CurrentRowIndex, CType(ColPosit, Integer))
+            If dvQUO.Count > 0 Then DataGrid1.CurrentCell = New DataGridCell(DataGrid1.CurrentRowIndex, CType(ColPosit, Integer))
         Catch eall As System.Exception
         End Try
 

@@ -108,6 +108,27 @@ Public Class ProjectsTests
         Assert.Equal("P-2", Main.NumEstimate.Text)
     End Sub
 
+    ' After Créer, the project just created is the current row and the one the panel shows, also after the list was
+    ' empty at login and after its last project was deleted.
+    <Fact>
+    Public Sub CreatedProjectIsTheCurrentOne()
+        Dim Main As OutlookForm = Session()
+        Dim Create As Action(Of String) = Sub(Number)
+                                              If Main.dvQUO.Count > 0 Then Answer(Sub(f) Reply(f, DialogResult.Yes))
+                                              CallHandler(Main, "ButtonNew_Click")
+                                              Main.NumEstimate.Text = Number
+                                              Main.LabelEstimate.Text = "Ecole " & Number
+                                              CallHandler(Main, "Buttonchange_Click")
+                                          End Sub
+        Create("P1")
+        Answer(Sub(f) Reply(f, DialogResult.OK))
+        CallHandler(Main, "ButtonDelete_Click")
+        Create("P1")
+        Create("P2")
+        Assert.Equal("P2", Main.dvQUO(Main.DataGrid1.CurrentRowIndex)("quo_apparentnumber"))
+        Assert.Equal("P2", Main.NumEstimate.Text)
+    End Sub
+
     <Fact>
     Public Sub NumberingRelativeToTheCustomerPrefixGivesTheNextNumber()
         Dim Main As OutlookForm = Session(String.Format(Project, "C12-0007"),
