@@ -598,7 +598,8 @@ Partial Public Class OutlookForm
                 DataGrid1.DataSource = Nothing
                 MyDv2.RowFilter = ""
             End If
-            DataGrid1.DataSource = dvQUO
+            ' Under Mono, binding the grid again to its own view moves its current row to the first one
+            If DataGrid1.DataSource IsNot dvQUO Then DataGrid1.DataSource = dvQUO
         End If
 
     End Sub

@@ -97,6 +97,20 @@ Public Class ProjectsTests
         Assert.False(Main.ButtonDelete.Enabled)
     End Sub
 
+    ' A project chosen in the Filtres panel, then Devis: Supprimer deletes the project the panel shows.
+    <Fact>
+    Public Sub DeleteAfterAPanelSwitchRemovesTheProjectShown()
+        Dim Main As OutlookForm = Session(String.Format(Project, "P-1"), String.Format(Project, "P-2"))
+        Activate(Main.MNUFilters)
+        Main.DataGrid1.CurrentCell = New DataGridCell(1, 1)
+        Pump()
+        Activate(Main.MenuButtonItem3)
+        Answer(Sub(f) Reply(f, DialogResult.OK))
+        CallHandler(Main, "ButtonDelete_Click")
+        Assert.Contains("P-2", Messages(Messages.Count - 1))
+        Assert.Equal("P-1", Query("SELECT GROUP_CONCAT(quo_apparentnumber) FROM estimates"))
+    End Sub
+
     <Fact>
     Public Sub RefreshShowsANewProjectAndBrowsingShowsTheCurrentRow()
         Dim Main As OutlookForm = Session(String.Format(Project, "P-1"))
