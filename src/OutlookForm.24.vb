@@ -584,6 +584,8 @@ Partial Public Class OutlookForm
             ' This is recorded before the empty-result check, so LastFilterApplied keeps the
             ' filter even when it matched nothing and the view is reset below.
             LastFilterApplied = TempFilter
+            ' Under Mono, binding the grid again to its own view moves its current row to the first one
+            If DataGrid1.DataSource IsNot dvQUO Then DataGrid1.DataSource = dvQUO
 
             ' With an empty TempFilter, every row shows, so a zero count here can only mean no
             ' rows at all.
@@ -594,12 +596,13 @@ Partial Public Class OutlookForm
                     Me.Cursor = Cursors.Default
                     MsgBox("Aucun projet ne correspond au filtre !" & vbCrLf & vbCrLf & "Tous les projets vont être affichés.", 64, "Pas de projet correspondant !")
                 End If
-                ' Under Mono a grid bound to an empty view is lost when the view fills again
+                ' Under Mono a grid bound to an empty view is lost when the view fills again: it is
+                ' bound again once filled, and put on its first row so that the panel follows it
                 DataGrid1.DataSource = Nothing
                 MyDv2.RowFilter = ""
+                DataGrid1.DataSource = dvQUO
+                If dvQUO.Count > 0 Then DataGrid1.CurrentCell = New DataGridCell(0, 1)
             End If
-            ' Under Mono, binding the grid again to its own view moves its current row to the first one
-            If DataGrid1.DataSource IsNot dvQUO Then DataGrid1.DataSource = dvQUO
         End If
 
     End Sub

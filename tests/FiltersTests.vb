@@ -81,18 +81,23 @@ Public Class FiltersTests
         Assert.Equal("P-1 P-3", Shown(Main))
     End Sub
 
-    ' A filter that matches nothing says so, then the grid shows every project again and stays usable.
+    ' A filter that matches nothing says so, then the grid shows every project again and stays usable; back in Devis
+    ' (the filter matches nothing again) the panel shows the grid's current project.
     <Fact>
     Public Sub FilterMatchingNothingShowsAllTheProjectsAgain()
         Dim Main As OutlookForm = Session(False)
         Main.FltNumEstimate.Text = "ZZZ"
         Assert.Equal("P-1 P-2 P-3", Shown(Main))
         Assert.Contains("Aucun projet ne correspond au filtre !", Messages(Messages.Count - 1))
+        Activate(Main.MNUBilans)
+        Assert.Equal("3", Main.nbprojects.Text)
         Main.DataGrid1.CurrentCell = New DataGridCell(2, 1)
         Assert.Equal(2, Main.DataGrid1.CurrentRowIndex)
         Assert.True(Main.DataGrid1.GetCellBounds(2, 1).Height > 0)
-        Activate(Main.MNUBilans)
-        Assert.Equal("3", Main.nbprojects.Text)
+        Pump()
+        Activate(Main.MenuButtonItem3)
+        Pump()
+        Assert.Equal(Main.dvQUO(Main.DataGrid1.CurrentRowIndex)("quo_apparentnumber"), Main.NumEstimate.Text)
     End Sub
 
     ' G9, G10, G18: the order and extended criteria, saved, reset, loaded back and deleted.

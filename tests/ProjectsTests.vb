@@ -24,10 +24,6 @@ Public Class ProjectsTests
         "quo_lastcostengnumber, quo_creationdate, quo_bounddate, quo_receiptdate, quo_lastresult, quo_doit, quo_lastcurrency) " &
         "VALUES ('{0}', 'Ecole', '', 1, '1;', 1, NOW(), NOW(), NOW(), 'en cours', 'oui', 'EUR')"
 
-    Private Sub Pump()
-        For i As Integer = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(10) : Next
-    End Sub
-
     ' Row 0 of a list window dropped on a field: what the list's DataGrid1_MouseDown hands over before its
     ' DoDragDrop (whose loop waits for a real pointer), then the field's own DragDrop handler.
     Private Sub Drop(ByVal Main As OutlookForm, ByVal List As Customers, ByVal Target As Control)

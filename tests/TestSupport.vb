@@ -91,6 +91,11 @@ Public Module TestSupport
         Dialog.AcceptButton.PerformClick()
     End Sub
 
+    ' Lets the form's timers run (the grid's cell change reaches the panel through Timer1).
+    Public Sub Pump()
+        For i As Integer = 1 To 30 : Application.DoEvents() : Threading.Thread.Sleep(10) : Next
+    End Sub
+
     Public Function AllControls(ByVal Parent As Control) As List(Of Control)
         Dim Found As New List(Of Control)
         For Each c As Control In Parent.Controls
