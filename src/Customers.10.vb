@@ -276,8 +276,10 @@ Partial Public Class Customers
 #Region "Créer une nouvelle catégorie TREEVIEW"
     Private Sub TreeView1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
         ' Only form 5 drags tree nodes. The drag starts from Timer1's next tick rather than inside
-        ' MouseDown.
+        ' MouseDown. The pressed node is selected now: under Mono the tree selects it only on its
+        ' own mouse-up, which the drag swallows, and the drop target reads the selected node.
         If CalledFromForm <> 5 Then Exit Sub
+        If TreeView1.GetNodeAt(e.X, e.Y) IsNot Nothing Then TreeView1.SelectedNode = TreeView1.GetNodeAt(e.X, e.Y)
         Timer1.Enabled = True
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -293,8 +295,9 @@ Partial Public Class Customers
             CurrentyDraggingTree = True
             DraggingFromWhichForm = 5
             ' DoDragDrop blocks until the drop ends. The dragged data is the TreeView control
-            ' itself.
-            DataGrid1.DoDragDrop(TreeView1, DragDropEffects.Copy)
+            ' itself. The drag starts from the tree: the grid is hidden in form 5, and under Mono
+            ' a hidden control's drag ends at once.
+            TreeView1.DoDragDrop(TreeView1, DragDropEffects.Copy)
         End If
     End Sub
     Private Sub TreeView1_BeforeLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView1.BeforeLabelEdit

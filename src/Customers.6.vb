@@ -397,7 +397,8 @@ CloseDataBase:
     Private Sub TreeView1_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) _
     Handles TreeView1.ItemDrag
         ' The TreeNode itself is the drag data. Its type name is the format that DragDrop,
-        ' DragEnter and DragOver test for.
+        ' DragEnter and DragOver test for. Form 5 drags the TreeView from Timer1 instead.
+        If CalledFromForm = 5 Then Exit Sub
         DoDragDrop(e.Item, DragDropEffects.Move)
     End Sub
 

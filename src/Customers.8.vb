@@ -61,6 +61,8 @@ Partial Public Class Customers
     End Sub
 
     Private Sub TreeView1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseUp
+        ' A release before Timer1's tick is a click: no drag starts.
+        Timer1.Enabled = False
         CurrentyDraggingTree = False
         TheDraggedCustomerRow = -1
         DraggingFromWhichForm = -1

@@ -234,6 +234,25 @@ Public Class ListsTests
         Assert.Equal("Bati (F1) 1", Main.Combofltforeman.Text & " " & Main.Xfltforeman.Text)
     End Sub
 
+    ' A group pressed in the Groupes tree, then dropped on Groupe: Timer1's drag hands over the TreeView (its loop needs a
+    ' real pointer and swallows the release), and Timer4 reads the group selected.
+    <Fact>
+    Public Sub GroupPressedInTheTreeAndDroppedOnTheProject()
+        Dim Main As OutlookForm = Session("CHEF", "INSERT INTO userstree (treeus_index, treeus_label) VALUES ('0001', 'Agence Nord'), ('0002', 'Agence Sud')")
+        Main.ButtonNew.PerformClick()
+        Activate(Main.MNUGroups)
+        Dim Tree As TreeView = Main.MyUsersList.TreeView1
+        Tree.Nodes(0).Expand()
+        Dim Sud As Rectangle = Tree.Nodes(0).Nodes(1).Bounds
+        CallHandler(Tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, Sud.X + 2, Sud.Y + 2, 0))
+        Main.MyUsersList.Timer1.Enabled = False
+        TheDraggedCustomerRow = 1
+        DraggingFromWhichForm = 5
+        CallHandler(Main, "GroupQuote_DragDrop", Main.GroupQuote, New DragEventArgs(New DataObject("System.Windows.Forms.TreeView", Tree), 1, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Pump()
+        Assert.Equal("Agence Sud 0002", Main.GroupQuote.Text & " " & Main.NumberGroup.Text)
+    End Sub
+
     ' G5, G17: "Fermer la fenêtre", then the list reopens where it was, on the category last shown.
     <Fact>
     Public Sub ClosedListReopensWhereItWasOnTheLastCategory()
