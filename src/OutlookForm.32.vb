@@ -316,15 +316,15 @@ Partial Public Class OutlookForm
                 ) Handles CustomerQuote.DragEnter
         ' A drop is accepted only when all three hold: DraggingFromWhichForm is 0 (the number
         ' DisplayCustomersWindow gives the customers list), a row is held (TheDraggedCustomerRow >
-        ' -1), and the data offers the DataGrid format. The field is then highlighted as a drop
-        ' target.
+        ' -1), and the data offers the DataGrid format. The field then takes the Window colour; its
+        ' border is left as it is, as in every drop field: under Mono a new border makes the field's
+        ' window anew, and the drag then loses its drop.
         If DraggingFromWhichForm <> 0 Then
             e.Effect = DragDropEffects.None
         Else
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.CustomerQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.CustomerQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -451,7 +451,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.ForemanQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.ForemanQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -516,7 +515,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.ArchitectQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.ArchitectQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -583,7 +581,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.DesignerQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.DesignerQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -650,7 +647,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.CipherQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.CipherQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -670,7 +666,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    CostQuote.BorderStyle = BorderStyle.FixedSingle
                     CostQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None
@@ -772,7 +767,6 @@ Partial Public Class OutlookForm
                 ' format the other fields require.
                 If e.Data.GetDataPresent("System.Windows.Forms.TreeView", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.GroupQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.GroupQuote.BackColor = SystemColors.Window
                 End If
             Else
@@ -829,7 +823,6 @@ Partial Public Class OutlookForm
             If TheDraggedCustomerRow > -1 Then
                 If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                     e.Effect = DragDropEffects.Copy
-                    Me.WhoGotItQuote.BorderStyle = BorderStyle.FixedSingle
                     Me.WhoGotItQuote.BackColor = SystemColors.Window
                 Else
                     e.Effect = DragDropEffects.None

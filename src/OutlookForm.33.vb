@@ -40,11 +40,10 @@ Partial Public Class OutlookForm
 
         'If the mouse is in the client area, Display the "can drop" mouse pointer
         If TheDraggedCustomerRow > -1 Then
-            ' FixedSingle marks the box as a valid target. DragLeave and ResetDragBoxesColors set
-            ' it back to Fixed3D.
+            ' The border is not changed here: under Mono a new border makes the box's window anew,
+            ' and the drag then loses its drop.
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                 e.Effect = System.Windows.Forms.DragDropEffects.Copy
-                ShownListBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
             Else
                 e.Effect = System.Windows.Forms.DragDropEffects.None
             End If
@@ -616,7 +615,6 @@ Partial Public Class OutlookForm
         If TheDraggedCustomerRow > -1 Then
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) Then
                 e.Effect = System.Windows.Forms.DragDropEffects.Copy
-                Combofltwhogotit.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
                 Combofltwhogotit.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = System.Windows.Forms.DragDropEffects.None

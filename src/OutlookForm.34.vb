@@ -28,9 +28,8 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.TreeView", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                ' The FixedSingle border marks the field as a valid target. BackColor stays
-                ' Window, so only the border changes. DragLeave restores Fixed3D.
-                ComboFltOwner.BorderStyle = BorderStyle.FixedSingle
+                ' BackColor stays Window. The border is not changed: under Mono a new border makes
+                ' the field's window anew, and the drag then loses its drop.
                 ComboFltOwner.BackColor = System.Drawing.SystemColors.Window
             End If
         Else
@@ -105,7 +104,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                Combofltcustomer.BorderStyle = BorderStyle.FixedSingle
                 Combofltcustomer.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None
@@ -214,7 +212,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                combofltcipher.BorderStyle = BorderStyle.FixedSingle
                 combofltcipher.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None
@@ -241,7 +238,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                CombofltCostEng.BorderStyle = BorderStyle.FixedSingle
                 CombofltCostEng.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None
@@ -369,7 +365,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                Combofltforeman.BorderStyle = BorderStyle.FixedSingle
                 Combofltforeman.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None
@@ -456,7 +451,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                CombofltBE.BorderStyle = BorderStyle.FixedSingle
                 CombofltBE.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None
@@ -546,7 +540,6 @@ Partial Public Class OutlookForm
             If e.Data.GetDataPresent("System.Windows.Forms.DataGrid", True) _
             Then
                 e.Effect = DragDropEffects.Copy
-                Combofltinge.BorderStyle = BorderStyle.FixedSingle
                 Combofltinge.BackColor = System.Drawing.SystemColors.Window
             Else
                 e.Effect = DragDropEffects.None

@@ -34,6 +34,26 @@ Public Class ProjectsTests
         CallHandler(Main, Target.Name & "_DragDrop", Target, New DragEventArgs(New DataObject("System.Windows.Forms.DataGrid", List.DataGrid1), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
     End Sub
 
+    ' Under Mono a field whose window is made anew while a drag is over it loses the drop: a drag entering a drop field
+    ' of the project or of the filters, from the list the field takes, leaves the field's window as it was.
+    <Fact>
+    Public Sub DragEnteringADropFieldKeepsItsWindow()
+        Dim Main As OutlookForm = Session()
+        CallHandler(Main, "ButtonNew_Click")
+        Main.DisplayFilters()
+        Dim Fields As Control() = {Main.CustomerQuote, Main.ForemanQuote, Main.ArchitectQuote, Main.DesignerQuote, Main.CipherQuote, Main.CostQuote, Main.GroupQuote,
+            Main.WhoGotItQuote, Main.ShownListBox, Main.Combofltwhogotit, Main.ComboFltOwner, Main.Combofltcustomer, Main.combofltcipher, Main.CombofltCostEng,
+            Main.Combofltforeman, Main.CombofltBE, Main.Combofltinge}
+        Dim Lists As Integer() = {0, 1, 1, 1, 2, 6, 5, 3, 3, 3, 5, 0, 2, 6, 1, 1, 1}
+        For i As Integer = 0 To Fields.Length - 1
+            TheDraggedCustomerRow = 0
+            DraggingFromWhichForm = Lists(i)
+            Dim Window As IntPtr = Fields(i).Handle
+            CallHandler(Fields(i), "OnDragEnter", New DragEventArgs(New DataObject(If(Lists(i) = 5, "System.Windows.Forms.TreeView", "System.Windows.Forms.DataGrid"), Main), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))
+            Assert.True(Window = Fields(i).Handle, Fields(i).Name)
+        Next
+    End Sub
+
     Private Function Stored(ByVal Column As String, ByVal Number As String) As String
         Return CStr(Query("SELECT " & Column & " FROM estimates WHERE quo_apparentnumber = ?p0", Number))
     End Function
