@@ -248,8 +248,8 @@ NewOwner:
 						Dim TestRows As Integer = 0
 						Dim IsInList As Boolean = False
 						
-						' Any error while scanning or converting is swallowed, and nothing is
-						' added in that case. The drag state is still reset afterwards.
+						' Any error while scanning or converting is reported, and nothing is
+						' added in that case. The drag state is then reset as on other error paths.
 						Try
 							
 							For TestRows = 0 To Outl.ShownListBox.Items.Count - 1
@@ -278,7 +278,13 @@ NewOwner:
 							Trim(DataGrid1.Item(TheDraggedCustomerRow, 1)) & ")" & Space(150) & _
 							Format(TheExchangedRecordNumber, "0"))
 							
-						Catch
+						Catch myerror As Exception
+							
+							MsgBox("Impossible d'ajouter cette personne à la liste !" & vbCrLf & myerror.Message, MsgBoxStyle.Exclamation, "Insertion impossible")
+							TheDraggedCustomerRow = -1
+							DraggingFromWhichForm = -1
+							TheExchangedRecordNumber = -1
+							Exit Sub
 							
 						End Try
 						
