@@ -31,7 +31,7 @@ Partial Public Class Customers
         Dim NewWidth As Integer
         Dim NewHeight As Integer
 
-        Dim objReader As System.IO.StreamReader
+        Dim objReader As System.IO.StreamReader = Nothing
         Dim PosFileName As String
 
         ' If there is a positioning file, use it to restore the window position and size
@@ -71,6 +71,8 @@ Partial Public Class Customers
 
             Catch ex As Exception
                 ' There are no previous parameters saved
+            Finally
+                If objReader IsNot Nothing Then objReader.Close()
             End Try
         End If
 
