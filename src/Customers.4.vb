@@ -347,8 +347,8 @@ Partial Public Class Customers
 
         If Outl.ConnectionOpen(True) Then  ' ouverture de outlook   ==========================================================================================================
 
+            Dim sr As IO.StreamReader = Nothing
             Try
-                Dim sr As IO.StreamReader
                 Dim ff As String
                 ff = "c:\classeur4.csv"
                 If Dir(ff) <> "" Then
@@ -409,6 +409,8 @@ Partial Public Class Customers
                 End If
 
             Catch ex As Exception
+            Finally
+                If sr IsNot Nothing Then sr.Close()
             End Try
 
         End If
