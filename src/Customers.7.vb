@@ -257,8 +257,9 @@ Partial Public Class Customers
                                 MyCommand.Parameters.AddWithValue("@tag", NodeDestination.Tag & "")
                                 Try
                                     ' Rows are scanned by index up to 100000. Any exception raised
-                                    ' at any row ends the whole loop and is discarded by the empty
-                                    ' Catch, so later selected rows keep their old category.
+                                    ' at any row ends the whole loop, so later selected rows keep
+                                    ' their old category. A database error is reported to the user;
+                                    ' any other exception is discarded by the empty Catch.
                                     For i = 0 To 100000
                                         If DataGrid1.IsSelected(i) Then
                                             '----------------------------------------------------------- Read the database
@@ -320,6 +321,8 @@ Partial Public Class Customers
                                         End If
                                     Next
 
+                                Catch ex As MySql.Data.MySqlClient.MySqlException
+                                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, "")
                                 Catch ex As Exception
                                 End Try
                             End If
@@ -356,14 +359,22 @@ Partial Public Class Customers
         'You cant drag a cipher to a customer !
         TargetNode = TheTree.SelectedNode
         ' Equal Tags mean the node was dropped onto itself.
-        If TargetNode.Tag = Node.Tag Then Beep() : Exit Sub
+        If TargetNode IsNot Nothing AndAlso TargetNode.Tag = Node.Tag Then Beep() : Exit Sub
+        ' A node cannot be moved under one of its own descendants.
+        Dim Ancestor As TreeNode = TargetNode
+        Do While Ancestor IsNot Nothing
+            If Ancestor Is Node Then Beep() : Exit Sub
+            Ancestor = Ancestor.Parent
+        Loop
+        Dim TargetText As String = ""
+        If TargetNode IsNot Nothing Then TargetText = TargetNode.Text
 
         ExtendCustomers = False
         '----------------------------------------------------------- Branch rights management
         If CalledFromForm = 4 Or CalledFromForm = 5 Then
 
             '----------------------------------------------------------- Display a confirmation message before to move then dragged node
-            CurrentValue = MsgBox("Cette opération va déplacer le groupe d'utilisateurs " & Node.Text & " vers " & TargetNode.Text & vbCrLf & vbCrLf & "Confirmez vous l'opération ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Déplacement d'un groupe d'utilisateurs ?")
+            CurrentValue = MsgBox("Cette opération va déplacer le groupe d'utilisateurs " & Node.Text & " vers " & TargetText & vbCrLf & vbCrLf & "Confirmez vous l'opération ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Déplacement d'un groupe d'utilisateurs ?")
 
             ' Anything but Yes aborts before the tree or the database is touched.
             Select Case CurrentValue
@@ -392,7 +403,7 @@ Partial Public Class Customers
 
         Else
             '----------------------------------------------------------- Display a confirmation message before to move then dragged node
-            CurrentValue = MsgBox("Cette opération va déplacer la catégorie " & Node.Text & " vers " & TargetNode.Text & vbCrLf & vbCrLf & "Confirmez vous l'opération ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Déplacement d'une catégorie ?")
+            CurrentValue = MsgBox("Cette opération va déplacer la catégorie " & Node.Text & " vers " & TargetText & vbCrLf & vbCrLf & "Confirmez vous l'opération ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Déplacement d'une catégorie ?")
             Select Case CurrentValue
                 Case MsgBoxResult.Yes
                 Case Else
@@ -422,7 +433,7 @@ Partial Public Class Customers
         ParentKey = Node.Tag
         ' Keys are made of 4-character segments. A parent Tag shorter than 4 characters is treated
         ' as the top level, so the new key gets no prefix.
-        If Len(ParentNode.Tag) >= 4 Then
+        If ParentNode IsNot Nothing AndAlso Len(ParentNode.Tag) >= 4 Then
             ParentIndexRaw = ParentNode.Tag
         Else
             ParentIndexRaw = ""
@@ -781,15 +792,26 @@ Partial Public Class Customers
 
             End Select
 
-            ' The moved node takes its new key, so a later drag of it starts from the key now
-            ' stored in the database.
+            ' The moved node and its descendants take their new keys, so a later drag of any of
+            ' them starts from the key now stored in the database.
             Node.Tag = Trim(ParentIndexRaw) & NewIndex
+            RetagChildNodes(Node, ParentKey, Trim(ParentIndexRaw) & NewIndex)
 
             Outl.ConnectionClose()
         Else
             Outl.CloseTheConnection()
         End If
 
+    End Sub
+
+    Private Sub RetagChildNodes(ByVal Parent As TreeNode, ByVal OldPrefix As String, ByVal NewPrefix As String)
+        Dim Child As TreeNode
+        For Each Child In Parent.Nodes
+            If Microsoft.VisualBasic.Left(CStr(Child.Tag & ""), Len(OldPrefix)) = OldPrefix Then
+                Child.Tag = NewPrefix & Mid(CStr(Child.Tag), Len(OldPrefix) + 1)
+            End If
+            RetagChildNodes(Child, OldPrefix, NewPrefix)
+        Next
     End Sub
 
 End Class
