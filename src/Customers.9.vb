@@ -231,8 +231,14 @@ Partial Public Class Customers
 
         End Select
 
-        cmd.Connection = Master()
-        cmd.ExecuteNonQuery()
+        Try
+            cmd.Connection = Master()
+            cmd.ExecuteNonQuery()
+        Catch ex As Exception
+            Outl.ConnectionClose()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "")
+            Return
+        End Try
 
         Outl.ConnectionClose()
 
