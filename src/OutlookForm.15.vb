@@ -82,7 +82,7 @@ Partial Public Class OutlookForm
         filename = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\Projects Monitor\LogAddress.ini"
         If Dir(filename, FileAttribute.Normal) <> "" Then
             Try
-                Dim cin As New System.IO.StreamReader(filename)
+                Using cin As New System.IO.StreamReader(filename)
                 ' The settings file is read by position. The first line is skipped, then address,
                 ' login, password, autoload flag and database follow, one per line.
                 Junk = cin.ReadLine
@@ -101,6 +101,7 @@ Partial Public Class OutlookForm
                 Catch
                 End Try
                 cin.Close()
+                End Using
 
                 ' The integer is compared with True, which is -1 in VB. The timer therefore starts
                 ' only when the stored flag is -1.
