@@ -166,6 +166,8 @@ Partial Public Class OutlookForm
 		Devis.Visible = False
 		DevisExt.Visible = False
 		Filtres.Visible = False
+		BilansExt.Visible = False
+		FilterExt.Visible = False
 		Application.DoEvents()
 		ToolBar1.Enabled = False
 		MNUDisplay.Visible = False
