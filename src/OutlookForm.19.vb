@@ -477,6 +477,7 @@ Partial Public Class OutlookForm
                     Next
                     Hdl.Close()
                 Catch ex As Exception
+                    If Hdl IsNot Nothing Then Hdl.Close()
                     'ERREUR
                     SetDefaultColumnsPositions()
                 End Try
@@ -495,6 +496,7 @@ Partial Public Class OutlookForm
                     Next
                     Hdl.Close()
                 Catch ex As Exception
+                    If Hdl IsNot Nothing Then Hdl.Close()
                     'ERREUR
                     SetDefaultColumnsPositions()
                 End Try
@@ -698,6 +700,7 @@ Partial Public Class OutlookForm
             ' widths and formats built above apply from the first display.
             DataGrid1.TableStyles.Add(ts)
 
+            Try
             ' Initialisation de l'objet MyCommand avec le nouvel objet SqlConnection
             MyCommand.Connection = Slave()
 
@@ -726,8 +729,13 @@ Partial Public Class OutlookForm
             ' Runs after dvQUO points to the new table and before the connection is closed.
             Call RefreshAllEstimatesBoxes()
 
-            'on ferme la connection
-            Outl.ConnectionClose()
+            Catch ex As Exception
+                Cursor = Cursors.Default
+                Throw
+            Finally
+                'on ferme la connection
+                Outl.ConnectionClose()
+            End Try
         Else
             'si la connection a rencontré un problème, il faut le spécifier pour ne pas avoir d'erreur fantome sur le botom bar
             Outl.CloseTheConnection()
