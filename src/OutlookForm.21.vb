@@ -45,6 +45,7 @@ Partial Public Class OutlookForm
         If Bilans.Visible Then
 
             FillBilans(False)
+            FromFireCellChanged = False
             Exit Sub
 
         Else
@@ -207,6 +208,7 @@ Partial Public Class OutlookForm
                     If Rowselected < dvQUO.Count Then
                         If DataGrid1.CurrentRowIndex >= 0 Then
                             If Outl.ConnectionOpen(True) Then
+                                Try
                                 mysqlcmds.Connection = Slave()
                                 ' The key is converted to Int32 and formatted with "0", so the SQL
                                 ' text receives a plain integer. Example: a cell holding 42 gives
@@ -688,9 +690,14 @@ Partial Public Class OutlookForm
                                     End Try
 
                                 End If
-                                ' Reached only when the connection was opened, and also when no
-                                ' quote row came back.
+                                Catch ex As Exception
+                                    FromFireCellChanged = False
+                                    Throw
+                                Finally
+                                ' Runs whenever the connection was opened, also when no quote row
+                                ' came back or a read failed.
                                 Outl.ConnectionClose()
+                                End Try
                             End If
                         End If
                     End If
