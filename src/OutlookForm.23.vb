@@ -86,8 +86,8 @@ Partial Public Class OutlookForm
     ''' </summary>
     Private Function EhanceFormat(ByVal ValuePassed As Double, ByVal TextToPostpone As String)
 
-        Dim ValueNumbers As String = Format(ValuePassed, "0.00")
-        Dim ValueCurrency As String = Format(ValuePassed, "Currency")
+        Dim ValueNumbers As String = Format(Math.Abs(ValuePassed), "0.00")
+        Dim ValueCurrency As String = Format(Math.Abs(ValuePassed), "Currency")
 
         Dim VCi As Integer
         Dim GroupFoundAtBegin As Boolean
@@ -116,6 +116,8 @@ Partial Public Class OutlookForm
                 End If
             Next VCi
         End If
+
+        If ValuePassed < 0 Then ValueCurrency = "-" & ValueCurrency
 
         If GroupFoundAtBegin Then
             EhanceFormat = TextToPostpone & " " & ValueCurrency
