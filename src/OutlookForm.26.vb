@@ -226,7 +226,7 @@ Partial Public Class OutlookForm
                         If Len(ListeConcurrents) > 255 Then
                             'On sait plus jouer pour le message de redressement
                             'L'utilisateur est trop bavard
-                            For p = Len(ListeConcurrents) To 200 Step -1
+                            For p = Len(ListeConcurrents) - 1 To 200 Step -1
                                 If Mid(ListeConcurrents, p, 1) = ";" Then
                                     Cursor = Cursors.Default
                                     MsgBox("Trop de concurrents ont été ajoutés pour ce projet, les derniers ont été supprimés !", 48 + 0 + 0 + 0, "Trop de concurrents")
@@ -243,7 +243,7 @@ Partial Public Class OutlookForm
 
         ' Nothing is written unless the connection opens and the currency check passed. The
         ' connection is closed at the end of this block on every path through it.
-        If Module1.Outl.ConnectionOpen(False) And Not AnyError Then
+        If Not AnyError AndAlso Module1.Outl.ConnectionOpen(False) Then
             Dim SelectCommand As New MySqlCommand
             Dim SelectDataAdapter As New MySqlDataAdapter
             Dim SelectDataTable As DataTable
