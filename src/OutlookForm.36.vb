@@ -359,6 +359,7 @@ Partial Public Class OutlookForm
             ContactFax = ""
             ContactEmail = ""
 
+            Try
             If ConnectionOpen(False) = True Then
                 CmdTemp.Connection = Slave()
                 CmdTemp.CommandText = "SELECT * FROM customers WHERE cli_index = @CustomerIndex"
@@ -373,7 +374,7 @@ Partial Public Class OutlookForm
 
             ' Only an exact single match is used. Zero or several rows leave every customer and
             ' contact field blank in the file.
-            If DataTemp.Count = 1 Then
+            If DataTemp IsNot Nothing AndAlso DataTemp.Count = 1 Then
 
                 Try
                     ' Each field is read in its own Try because converting a null column to String
@@ -459,7 +460,9 @@ Partial Public Class OutlookForm
 
             End If
 
+            Finally
             ConnectionClose()
+            End Try
 
             ' False overwrites the file, so each export replaces the previous one. A missing
             ' folder throws here and lands in the Catch below.
