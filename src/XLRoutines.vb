@@ -8,8 +8,8 @@ Imports Microsoft.Win32
 
 Module XLRoutines
 
-    Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As Long) As Long
-    Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As Long, ByVal wMsg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
+    Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As IntPtr) As IntPtr
+    Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
 
     Friend Sub GetExcel(ByRef ArrayPassed As Object, ByRef FormattedArray As Object)
@@ -111,7 +111,7 @@ Module XLRoutines
                             Case HorizontalAlignment.Left
                                 XLapp.application.Activesheet.columns(GetSpreadSheetLetters(ColumnPrinted) & ":" & GetSpreadSheetLetters(ColumnPrinted)).HorizontalAlignment = 2
                             Case HorizontalAlignment.Right
-                                XLapp.application.Activesheet.columns(GetSpreadSheetLetters(ColumnPrinted) & ":" & GetSpreadSheetLetters(ColumnPrinted)).HorizontalAlignment = 1
+                                XLapp.application.Activesheet.columns(GetSpreadSheetLetters(ColumnPrinted) & ":" & GetSpreadSheetLetters(ColumnPrinted)).HorizontalAlignment = -4152
                         End Select
                         'Allow overflow of data in each cell to print on multiple lines
                         XLapp.application.Activesheet.columns(GetSpreadSheetLetters(ColumnPrinted) & ":" & GetSpreadSheetLetters(ColumnPrinted)).WrapText = True
@@ -121,23 +121,23 @@ Module XLRoutines
             Next
 
             'treat the top info row
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").HorizontalAlignment = 3 'center
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").HorizontalAlignment = 3 'center
             ' Border indexes 1 to 4 are the left, right, top and bottom edges of each cell; line
             ' style 1 is continuous.
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Borders(1).LineStyle = 1
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Borders(2).LineStyle = 1
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Borders(3).LineStyle = 1
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Borders(4).LineStyle = 1
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Interior.ColorIndex = 36
-            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & "1").Interior.Pattern = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Borders(1).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Borders(2).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Borders(3).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Borders(4).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Interior.ColorIndex = 36
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & "1").Interior.Pattern = 1
 
             ' Body cells get only side borders, plus a bottom edge on the last row.
-            XLapp.application.Activesheet.Range("B1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(1).LineStyle = 1
-            XLapp.application.Activesheet.Range("B1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(2).LineStyle = 1
-            XLapp.application.Activesheet.Range("B" & Format(UBound(ArrayPassed, 1) + 1, "0") & ":" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(4).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(1).LineStyle = 1
+            XLapp.application.Activesheet.Range("A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(2).LineStyle = 1
+            XLapp.application.Activesheet.Range("A" & Format(UBound(ArrayPassed, 1) + 1, "0") & ":" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & Format(UBound(ArrayPassed, 1) + 1, "0")).Borders(4).LineStyle = 1
 
             'added orientation Landscape for printed worksheet
-            XLapp.application.Activesheet.PageSetup.PrintArea = "A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2)) & Format(UBound(ArrayPassed, 1) + 1, "0")
+            XLapp.application.Activesheet.PageSetup.PrintArea = "A1:" & GetSpreadSheetLetters(UBound(ArrayPassed, 2) + 1) & Format(UBound(ArrayPassed, 1) + 1, "0")
             ' Repeats the header row on every printed page.
             XLapp.application.Activesheet.PageSetup.PrintTitleRows = "$1:$1"
             XLapp.application.Activesheet.PageSetup.Orientation = 2 'Lansdscape
@@ -170,18 +170,18 @@ Module XLRoutines
     End Sub
 
     Friend Function DetectExcel() As Boolean
-        Dim XLAppHwnd As Long
-        Dim RetVal As Long
+        Dim XLAppHwnd As IntPtr
+        Dim RetVal As IntPtr
 
         ' If Excel is not running, return false
-        XLAppHwnd = FindWindow("XLMAIN", 0)
-        If XLAppHwnd = 0 Then
+        XLAppHwnd = FindWindow("XLMAIN", IntPtr.Zero)
+        If XLAppHwnd = IntPtr.Zero Then
             DetectExcel = False
         Else
             ' If Excel is running, then bring it to the
             ' foreground and return True
             DetectExcel = True
-            RetVal = SendMessage(XLAppHwnd, &H412, 0, 0)
+            RetVal = SendMessage(XLAppHwnd, &H412, IntPtr.Zero, IntPtr.Zero)
         End If
     End Function
 
