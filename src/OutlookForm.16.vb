@@ -51,7 +51,7 @@ Partial Public Class OutlookForm
         Try
             FullPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\Projects Monitor\UserID.ini"
             If Dir(FullPath) <> "" Then
-                Dim SR As StreamReader = New StreamReader(FullPath)
+                Using SR As StreamReader = New StreamReader(FullPath)
                 Dim user As String
                 Dim pwd As String
                 Dim automatic As Integer
@@ -69,6 +69,7 @@ Partial Public Class OutlookForm
                     SharedString3 = ""
                 End If
                 SR.Close()
+                End Using
             End If
         Catch ex As Exception
             Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -230,7 +230,7 @@ Partial Public Class OutlookForm
             FullFileName = _
             System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + "\Projects Monitor\" & ListBox1.Items(ListBox1.SelectedIndex) & ".fltr"
 
-            Dim MyReader As New System.IO.StreamReader(FullFileName)
+            Using MyReader As New System.IO.StreamReader(FullFileName)
             ' Skip the blank first line, then read the owner.
             Buffer = MyReader.ReadLine
             Buffer = MyReader.ReadLine
@@ -478,6 +478,7 @@ Partial Public Class OutlookForm
             End If
 
             MyReader.Close()
+            End Using
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MsgBox("Impossible de lire le fichier " + FullFileName + vbNewLine + vbNewLine + ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Lecture impossible")
