@@ -137,6 +137,27 @@ Public Class ListsTests
         Assert.Equal(0, Root.Nodes.Count)
     End Sub
 
+    ' A drop that comes back over the dragged category's own subcategory is refused (the Yes kept for it goes to the next
+    ' move); a category moved with its subcategory: the subcategory, dragged next, moves its rows.
+    <Fact>
+    Public Sub SubcategoryOfAMovedCategoryMovesItsRowsNext()
+        Dim Main As OutlookForm = Session("CHEF", "INSERT INTO customerstree (treecli_index, treecli_label) VALUES ('0001', 'Paris'), ('00010001', 'Nord'), ('0002', 'Lyon')", _
+            "INSERT INTO customers (cli_number, cli_company, cli_whoownlevel1) VALUES ('N1', 'Dupont', '00010001')")
+        Dim List As Customers = Open(Main, 0)
+        Dim Root As TreeNode = List.TreeView1.Nodes(0)
+        Dim Lyon As TreeNode = Root.Nodes(0), Paris As TreeNode = Root.Nodes(1), Nord As TreeNode = Paris.Nodes(0)
+        List.TreeView1.SelectedNode = Nord
+        Answer(Sub(b) Reply(b, DialogResult.Yes))
+        DropOnTree(List, Paris, Nord)
+        Assert.Same(Root, Paris.Parent)
+        DropOnTree(List, Paris, Lyon)
+        Assert.Equal("0002|00020001|000200010001", Query("SELECT GROUP_CONCAT(treecli_index ORDER BY 1 SEPARATOR '|') FROM customerstree"))
+        Answer(Sub(b) Reply(b, DialogResult.Yes))
+        DropOnTree(List, Nord, Root)
+        Assert.Equal("0001|0002|00020001", Query("SELECT GROUP_CONCAT(treecli_index ORDER BY 1 SEPARATOR '|') FROM customerstree"))
+        Assert.Equal("0001", Query("SELECT cli_whoownlevel1 FROM customers"))
+    End Sub
+
     ' Outils > Utilisateurs (modal): the scope combo "Branche seule" shows the users outside any group, then one is deleted;
     ' "Fermer la fenêtre" stores the window's position and gives back a main window that answers.
     <Fact>
