@@ -80,7 +80,7 @@ Public Class ExportTests
         Assert.Contains("""Chef""", Users(1))
     End Sub
 
-    ' G14: the competitors list gave "Erreur d'export !" and no sheet.
+    ' The competitors list gave "Erreur d'export !" and no sheet.
     <Fact>
     Public Sub CompetitorsListExportGivesItsRows()
         Dim Main As OutlookForm = Session("INSERT INTO competitors (com_number, com_company) VALUES ('K7', 'Rival')")

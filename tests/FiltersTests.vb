@@ -39,7 +39,7 @@ Public Class FiltersTests
         Return String.Join(" ", Numbers)
     End Function
 
-    ' G2, G8, G20: text, a dropped customer and its contact, the result list, dates, amounts and the cost engineer typed.
+    ' Text, a dropped customer and its contact, the result list, dates, amounts and the cost engineer typed.
     <Fact>
     Public Sub EachCriterionNarrowsTheList()
         Dim Main As OutlookForm = Session(False)
@@ -100,7 +100,7 @@ Public Class FiltersTests
         Assert.Equal(Main.dvQUO(Main.DataGrid1.CurrentRowIndex)("quo_apparentnumber"), Main.NumEstimate.Text)
     End Sub
 
-    ' G9, G10, G18: the order and extended criteria, saved, reset, loaded back and deleted.
+    ' The order and extended criteria, saved, reset, loaded back and deleted.
     <Fact>
     Public Sub SavedFilterLoadsBackAndResetRestoresTheDefaults()
         Dim Main As OutlookForm = Session(True)
@@ -132,7 +132,7 @@ Public Class FiltersTests
         Assert.DoesNotContain("Prévues", Main.ListBox1.Items.Cast(Of String))
     End Sub
 
-    ' G2, G19, G23: counts and amounts per result, for the whole list, after a refresh, and for the last row alone.
+    ' Counts and amounts per result, for the whole list, after a refresh, and for the last row alone.
     <Fact>
     Public Sub StatisticsCountAndSumPerResult()
         Dim Main As OutlookForm = Session(False)
@@ -152,7 +152,7 @@ Public Class FiltersTests
         Assert.Equal(Format(Main.dvQUO(Last)("quo_lastamount"), "#,##0"), Main.amountprojects.Text)
     End Sub
 
-    ' G4, G12: a column moved and resized keeps its place and width at the next login; "ResetDefaults" restores them.
+    ' A column moved and resized keeps its place and width at the next login; "ResetDefaults" restores them.
     <Fact>
     Public Sub ColumnLayoutIsKeptAtTheNextLogin()
         Dim Main As OutlookForm = Session(False)

@@ -31,7 +31,7 @@ Public Class ListsTests
         Return Messages(Messages.Count - 1)
     End Function
 
-    ' G7: an intervenant's contact is read and deleted in its own table (a client contact has the same id).
+    ' An intervenant's contact is read and deleted in its own table (a client contact has the same id).
     <Theory>
     <InlineData(0, "customers", "cli", "contactsincustomer", "forcus")>
     <InlineData(1, "foremen", "for", "contactsinforeman", "forfor")>
@@ -76,7 +76,7 @@ Public Class ListsTests
     Private Const Project As String = "INSERT INTO estimates SET quo_apparentnumber = 'P-1', quo_title = 'Ecole', quo_comment = '', " &
         "quo_creationdate = NOW(), quo_bounddate = NOW(), quo_receiptdate = NOW(), quo_lastresult = 'en cours', quo_doit = 'oui', "
 
-    ' G13: a competitor listed first in a project ("1;7;") is in use.
+    ' A competitor listed first in a project ("1;7;") is in use.
     <Theory>
     <InlineData(0, "customers", "cli", "quo_customerindex = 1")>
     <InlineData(1, "foremen", "for", "quo_be = 1")>
@@ -210,7 +210,7 @@ Public Class ListsTests
         Assert.Equal(4, List.DataV.Count)
     End Sub
 
-    ' G6: a user of a group with the competitors' rights and the ciphers' categorize right only.
+    ' A user of a group with the competitors' rights and the ciphers' categorize right only.
     <Fact>
     Public Sub UserWithoutARightIsRefusedInTheRightList()
         Dim Main As OutlookForm = Session("BOB", "INSERT INTO userstree (treeus_index, treeus_label) VALUES ('0001', 'Agence')",
@@ -274,7 +274,7 @@ Public Class ListsTests
         Assert.Equal("Agence Sud 0002", Main.GroupQuote.Text & " " & Main.NumberGroup.Text)
     End Sub
 
-    ' G5, G17: "Fermer la fenêtre", then the list reopens where it was, on the category last shown.
+    ' "Fermer la fenêtre", then the list reopens where it was, on the category last shown.
     <Fact>
     Public Sub ClosedListReopensWhereItWasOnTheLastCategory()
         Dim Main As OutlookForm = Session("CHEF", "INSERT INTO customerstree (treecli_index, treecli_label) VALUES ('0001', 'Paris')")

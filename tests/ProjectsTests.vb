@@ -76,7 +76,7 @@ Public Class ProjectsTests
         Assert.Equal("Rival (K7)", Trim(Left(Main.ShownListBox.Items(0), 100)))
     End Sub
 
-    ' G1, G3: "Modifier" then "Appliquer" keeps the competitors and the responsable d'études; a right-click removes the customer.
+    ' "Modifier" then "Appliquer" keeps the competitors and the responsable d'études; a right-click removes the customer.
     <Fact>
     Public Sub ModifyKeepsCompetitorsAndCostEngineer()
         Dim Main As OutlookForm = Session(String.Format(Project, "P-1"))
@@ -172,7 +172,7 @@ Public Class ProjectsTests
         Assert.Equal("1", Stored("quo_customerindex", "C12-0008"))
     End Sub
 
-    ' G22: after a project was modified, a new project under that number is refused.
+    ' After a project was modified, a new project under that number is refused.
     <Fact>
     Public Sub DuplicateNumberIsRefused()
         Dim Main As OutlookForm = Session(String.Format(Project, "P-1"))
@@ -186,7 +186,7 @@ Public Class ProjectsTests
         Assert.Equal(1L, CLng(Query("SELECT COUNT(*) FROM estimates")))
     End Sub
 
-    ' G16: a blank project starts "privé"; the study and result rules enable and clear the fields.
+    ' A blank project starts "privé"; the study and result rules enable and clear the fields.
     <Fact>
     Public Sub StudyAndResultRules()
         Dim Main As OutlookForm = Session()

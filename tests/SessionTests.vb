@@ -22,7 +22,7 @@ Public Class SessionTests
         CType(Box, Connect).okbutton.PerformClick()
     End Sub
 
-    ' G15: a reserved base name is refused and changes nothing; the settings are saved; Connexion is then refused by
+    ' A reserved base name is refused and changes nothing; the settings are saved; Connexion is then refused by
     ' the licence check (checkdata is empty).
     <Fact>
     Public Sub SettingsAreSavedAndConnexionIsRefusedByTheLicence()
