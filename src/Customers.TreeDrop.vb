@@ -807,8 +807,8 @@ Partial Public Class Customers
     Private Sub RetagChildNodes(ByVal Parent As TreeNode, ByVal OldPrefix As String, ByVal NewPrefix As String)
         Dim Child As TreeNode
         For Each Child In Parent.Nodes
-            If Microsoft.VisualBasic.Left(CStr(Child.Tag & ""), Len(OldPrefix)) = OldPrefix Then
-                Child.Tag = NewPrefix & Mid(CStr(Child.Tag), Len(OldPrefix) + 1)
+            If Microsoft.VisualBasic.Left(Child.Tag & "", Len(OldPrefix)) = OldPrefix Then
+                Child.Tag = NewPrefix & Mid(Child.Tag, Len(OldPrefix) + 1)
             End If
             RetagChildNodes(Child, OldPrefix, NewPrefix)
         Next
