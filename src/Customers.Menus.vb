@@ -210,11 +210,12 @@ Partial Public Class Customers
                         End Try
                     Catch myerror As MySql.Data.MySqlClient.MySqlException
                         MsgBox("Impossible de supprimer l'enregistrement dans la base." & vbCrLf & vbCrLf & myerror.Message, MsgBoxStyle.Critical, "Suppression impossible")
+                        CanDelete = False
                     End Try
                     'ON SUPPRIME LES CONTACTS ASSOCIES
-                    If CalledFromForm < 2 Then
-                        ' Only customers (0) and foremen (1) get here. Their contact rows are
-                        ' keyed by the deleted id.
+                    If CalledFromForm < 2 And CanDelete Then
+                        ' Only customers (0) and foremen (1) whose row was deleted get here. Their
+                        ' contact rows are keyed by the deleted id.
                         If Outl.ConnectionOpen(False) Then
                             Select Case CalledFromForm
                                 Case 0
