@@ -115,6 +115,8 @@ Partial Public Class Customers
 
         GridFirstRow = CType(MyHitTestInfo.Row, Integer)
         GridFirstColumn = CType(MyHitTestInfo.Column, Integer)
+        ' A drop off the rows (empty space, a column header) has no row and is ignored.
+        If GridFirstRow < 0 Then Return
 
 
         ' Column 0 holds the record index. DirectCast only succeeds when the cell holds a boxed

@@ -127,6 +127,17 @@ Public Class ListsTests
         Dim Nord As TreeNode = List.TreeView1.SelectedNode
         Assert.Equal("0001 Paris|0002 Nouvelle catégorie", Query("SELECT GROUP_CONCAT(treecli_index, ' ', treecli_label ORDER BY 1 SEPARATOR '|') FROM customerstree"))
         List.TreeView1.SelectedNode = Root
+        ' Paris dropped on the grid: below the rows it is ignored, on the row it goes to the client once confirmed.
+        Dim Grid As DataGrid = List.DataGrid1
+        Dim DropOnGrid As Action(Of Point) = Sub(At)
+                                                 At = Grid.PointToScreen(At)
+                                                 CallHandler(List, "DataGrid1_DragDrop", Grid, New DragEventArgs(New DataObject("System.Windows.Forms.TreeNode", Paris), 1, At.X, At.Y, DragDropEffects.All, DragDropEffects.None))
+                                             End Sub
+        DropOnGrid(New Point(40, Grid.Height - 8))
+        Assert.Equal("", Query("SELECT cli_whoownlevel1 FROM customers"))
+        Answer(Sub(b) Reply(b, DialogResult.Yes))
+        DropOnGrid(Grid.GetCellBounds(0, 2).Location + New Size(2, 2))
+        Assert.Equal("0001", Query("SELECT cli_whoownlevel1 FROM customers"))
         TheDraggedCustomerRow = 0
         Answer(Sub(b) Reply(b, DialogResult.Yes))
         DropOnTree(List, List.DataGrid1, Nord)
