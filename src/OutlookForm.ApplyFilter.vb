@@ -317,22 +317,22 @@ Partial Public Class OutlookForm
             End If
 
             If Trim(FltCus.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactincustomer] = '" & Trim(VB.Left(FltCus.Text, 100)) & "'"
+                TSamp(Pos) = "[quo_contactincustomer] = '" & Replace(Trim(VB.Left(FltCus.Text, 100)), "'", "''") & "'"
                 Pos += 1
             End If
 
             If Trim(FltFor.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactinforeman] = '" & Trim(VB.Left(FltFor.Text, 100)) & "'"
+                TSamp(Pos) = "[quo_contactinforeman] = '" & Replace(Trim(VB.Left(FltFor.Text, 100)), "'", "''") & "'"
                 Pos += 1
             End If
 
             If Trim(FltBe.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactinbe] = '" & Trim(VB.Left(FltBe.Text, 100)) & "'"
+                TSamp(Pos) = "[quo_contactinbe] = '" & Replace(Trim(VB.Left(FltBe.Text, 100)), "'", "''") & "'"
                 Pos += 1
             End If
 
             If Trim(FltInge.Text) <> "" Then
-                TSamp(Pos) = "[quo_contactininge] = '" & Trim(VB.Left(FltInge.Text, 100)) & "'"
+                TSamp(Pos) = "[quo_contactininge] = '" & Replace(Trim(VB.Left(FltInge.Text, 100)), "'", "''") & "'"
                 Pos += 1
             End If
 
@@ -449,8 +449,8 @@ Partial Public Class OutlookForm
                     StrTemp = VB.Left(StrTemp, InStr(StrTemp, ")") - 1)
                     TSamp(Pos) = "[quo_whogotit] like '%(" & StrTemp & ")%'"
                 Else
-                    StrTemp = Trim(Combofltwhogotit.Text)
-                    TSamp(Pos) = "[quo_whogotit] like '%(" & StrTemp & "%'"
+                    StrTemp = Replace(Trim(Combofltwhogotit.Text), "'", "''")
+                    TSamp(Pos) = "[quo_whogotit] like '%" & StrTemp & "%'"
                 End If
                 Pos += 1
             End If

@@ -121,8 +121,9 @@ Partial Public Class OutlookForm
         End If
 
         ' The pattern is returned even when Wrong is True, so callers must test Wrong before using
-        ' it. By then the message box has already been shown.
-        ChangeToMySQL = TempString
+        ' it. By then the message box has already been shown. An apostrophe is doubled, so it
+        ' stays inside the quoted pattern.
+        ChangeToMySQL = Replace(TempString, "'", "''")
 
     End Function
 

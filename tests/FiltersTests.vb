@@ -6,14 +6,15 @@ Public Class FiltersTests
 
     ' A user of the group "Agence Nord" on a base with three projects of that group; the Filtres panel shown.
     '   P-1: Dupont (C12), contact Ann, gagné, 1000 EUR, answer 2020, responsable d'études Martin, order reçue.
-    '   P-2: Durand (C13), non spécifié (N/A), 5000 EUR, answer 2021.
-    '   P-3: Dupont (C12), contact Bob, perdu, 20000 EUR, answer 2022, Martin, order prévue, sensible.
+    '   P-2: L'Escale (C13), non spécifié (N/A), 5000 EUR, answer 2021.
+    '   P-3: Dupont (C12), contact Bob O'Neil, perdu, 20000 EUR, answer 2022, Martin, order prévue, sensible, won by L'Atelier (K1).
     Private Function Session(ByVal Extended As Boolean) As OutlookForm
         FreshDatabase()
         Query("INSERT INTO userstree VALUES ('0001', 'Agence Nord', '', NULL)")
         Query("INSERT INTO databaseusers (us_login, us_password, us_username, us_whoownlevel1) VALUES ('CHEF', 'x', 'Chef', '0001')")
-        Query("INSERT INTO customers (cli_number, cli_company) VALUES ('C12', 'Dupont'), ('C13', 'Durand')")
-        Query("INSERT INTO contactsincustomer (forcus_number, forcus_contact_name) VALUES (1, 'Ann'), (1, 'Bob')")
+        Query("INSERT INTO customers (cli_number, cli_company) VALUES ('C12', 'Dupont'), ('C13', 'L''Escale')")
+        Query("INSERT INTO contactsincustomer (forcus_number, forcus_contact_name) VALUES (1, 'Ann'), (1, 'Bob O''Neil')")
+        Query("INSERT INTO competitors (com_number, com_company) VALUES ('K1', 'L''Atelier')")
         Query("INSERT INTO costeng (cos_number, cos_costengname) VALUES ('E1', 'Martin')")
         If Extended Then Query("INSERT INTO settings VALUES ('SHOWXTENDED', 'True')")
         Query("INSERT INTO estimates (quo_whoownlevel1, quo_apparentnumber, quo_customerindex, quo_contactincustomer, quo_lastresult, quo_doit, " &
@@ -22,6 +23,7 @@ Public Class FiltersTests
               "('0001', 'P-2', 2, 0, 'N/A', 'oui', 5000, 'EUR', '2021-05-01', NOW(), NOW(), 0, 'non', 'non', 'B', '', ''), " &
               "('0001', 'P-3', 1, 2, 'perdu', 'oui', 20000, 'EUR', '2022-05-01', NOW(), NOW(), 1, 'prévue', 'oui', 'C', '', '')")
         Query("UPDATE estimates SET quo_orderingdate = NOW(), quo_expectedenddate = NOW(), quo_realenddate = NOW()")
+        Query("UPDATE estimates SET quo_whogotit = 1 WHERE quo_apparentnumber = 'P-3'")
         Dim Main As OutlookForm = MainForm()
         Login(Main, "CHEF", "x")
         Activate(Main.MNUFilters)
@@ -39,13 +41,20 @@ Public Class FiltersTests
         Return String.Join(" ", Numbers)
     End Function
 
-    ' Text, a dropped customer and its contact, the result list, dates, amounts and the cost engineer typed.
+    ' Text, a dropped customer and its contact, the result list, dates, amounts and the cost engineer typed; names with an
+    ' apostrophe typed or chosen, the winner by its name alone.
     <Fact>
     Public Sub EachCriterionNarrowsTheList()
         Dim Main As OutlookForm = Session(False)
         Assert.Equal("P-1 P-2 P-3", Shown(Main))
         Main.FltNumEstimate.Text = "P-2"
         Assert.Equal("P-2", Shown(Main))
+        Main.Button8.PerformClick()
+        Main.Combofltcustomer.Text = "L'Escale*"
+        Assert.Equal("P-2", Shown(Main))
+        Main.Button8.PerformClick()
+        Main.Combofltwhogotit.Text = "L'Atelier"
+        Assert.Equal("P-3", Shown(Main))
         Main.Button8.PerformClick()
 
         ' Dupont, row 0 of the customers list, dropped as the list's DataGrid1_MouseDown hands it over.
