@@ -776,6 +776,7 @@ Partial Public Class OutlookForm
             Me.amountnofuture.Text = "monnaies différentes"
             Me.amountNA.Text = "monnaies différentes"
             Me.amountrunning.Text = "monnaies différentes"
+            Me.AmountEstimates.Text = "monnaies différentes"
             ' AmountEstimates at 0 makes the Mont/Devis cause column show 0.00%.
             AmountEstimates = 0
             AmountTotalProjects = 0

@@ -152,6 +152,9 @@ Public Class FiltersTests
         Query("INSERT INTO estimates (quo_whoownlevel1, quo_apparentnumber, quo_lastresult, quo_doit, quo_lastamount, quo_lastcurrency) VALUES ('0001', 'P-4', 'en cours', 'oui', 700, 'EUR')")
         Activate(Main.MNURefresh)
         Assert.Equal({"4", "1"}, {Main.nbprojects.Text, Main.nbrunning.Text})
+        Query("UPDATE estimates SET quo_lastcurrency = 'USD' WHERE quo_apparentnumber = 'P-4'")
+        Activate(Main.MNURefresh)
+        Assert.Equal("monnaies différentes", Main.AmountEstimates.Text)
 
         Dim Last As Integer = Main.dvQUO.Count - 1
         Main.DataGrid1.CurrentCell = New DataGridCell(Last, 1)
